@@ -1,0 +1,60 @@
+Partial Class Main
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmsUser As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuUserNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuUserEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuUserDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsLS As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuLSNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLsEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuLsDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsGroup As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuGroupNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuGroupEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuGroupDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbRun As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbStop As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbRefresh As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmsServices As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuServiceStart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuServiceProperties As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuServiceStop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pnlLS As System.Windows.Forms.Panel
+    Friend WithEvents ToolStripLSStatus As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripCSStatus As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents NewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileNewGroup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileNewUser As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmsPlugin As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuPluginDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pnlExtension As System.Windows.Forms.Panel
+    Friend WithEvents pnlPluginlist As System.Windows.Forms.Panel
+    Friend WithEvents mnuPluginOpen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UserImportExportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearPasswordToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ServicesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UsersToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PluginsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LinkServerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripLSProStatus As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents cmsClusterLinkserver As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuClusterLinkserverNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuClusterLinkserverEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuClusterLinkserverDelete As System.Windows.Forms.ToolStripMenuItem
+
+End Class
