@@ -91,7 +91,10 @@ Public Class LinkServerService
         Try
             ' Asks the service control manager to wait 30 seconds (30000 ms) more for startup to
             ' finish.
-            Me.RequestAdditionalTime(30000)
+            Try
+                Me.RequestAdditionalTime(30000)
+            Catch ex As NotImplementedException
+            End Try
 
             ' set the current directory to the same directory as the application,
             ' rather than to 'c:\winnt\system32'.
@@ -134,7 +137,7 @@ Public Class LinkServerService
         Dim p As Process
         Try
             p = System.Diagnostics.Process.GetCurrentProcess()
-            Dim fi As New FileInfo(p.MainModule.FileName)
+            Dim fi As New FileInfo(System.Reflection.Assembly.GetExecutingAssembly().Location)
             Return fi.Directory.FullName
         Finally
             p = Nothing

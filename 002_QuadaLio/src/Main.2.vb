@@ -22,8 +22,7 @@ Partial Public Class Main
 
 #Region " Variables "
 
-    Private Property IsWebBrowserSSL As Boolean
-    Private Property WebBrowserSSLCertificate As String
+    Private _text As String
 
 #End Region
 
@@ -36,6 +35,7 @@ Partial Public Class Main
             Dim appPath As String = My.Application.Info.DirectoryPath
 
             Me.Text = String.Format("{0}  (V{1})", Text, ToVersionString(My.Application.Info.Version))
+            _text = Me.Text
 
             m_services(0, 0) = "OutputMessengerServer"
             m_services(0, 1) = "Output Messenger Server"

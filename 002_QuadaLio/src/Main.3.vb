@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports SortOrder = System.Windows.Forms.SortOrder
 Imports System.Data.OleDb
 Imports System.Security.AccessControl
 Imports OM.OMLS.Packets

@@ -565,7 +565,7 @@ Partial Public Class Main
 
                         ' The web API is told only when the room had members.
                         If (room_users_key.Length > 0) Then
-                            Dim del As Boolean = WebAPIClient.DeleteChatRoom(roomdata.RoomKey, room_users_key.ToString())
+                            WebAPIClient.DeleteChatRoom(roomdata.RoomKey, room_users_key.ToString())
                         End If
 
                     End If

@@ -11,6 +11,7 @@ Imports OM.OMLSDB
 Imports System.ServiceProcess
 Imports OM.OMLSDB.DTO
 Imports System.Text.RegularExpressions
+Imports Group = OM.OMLSDB.DTO.Group
 Imports System.Net.Mail
 Imports OM.OMLS
 Imports OM.PluginService
@@ -238,6 +239,14 @@ Partial Public Class Main
 
         ' This sits outside Try, so the cursor is reset even when the dialog fails to load.
         Me.Cursor = Cursors.Default
+    End Sub
+
+    Public Sub AppendFile(ByVal ex As Exception)
+        Func.AppendFile(ex)
+    End Sub
+
+    Public Sub AppendFile(ByVal s As String, ByVal ex As Exception)
+        Func.AppendFile(s, ex)
     End Sub
 
     Public Sub AppendFile(ByVal s As String)

@@ -27,8 +27,6 @@ Imports QuadaLio.ConfigOpt
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-    Private Property IsWebBrowserSSL As Boolean
-    Private Property WebBrowserSSLCertificate As String
 
     Private Function SaveSettings() As Boolean
         Try

@@ -572,7 +572,7 @@ Public Class OMNewAnnualKeyValidation
 
     End Function
 
-    Public Function GetRegistrationInfo(ByVal pRegID As String) As String
+    Public Function GetRegistrationInfo(ByVal pRegID As String) As String Implements ILSKeyValidation.GetRegistrationInfo
 
         Dim vStartDateStr As String
         Dim vStartDay, vStartMonth, vStartYear As String

@@ -444,7 +444,7 @@ Public Class OMNewPerpetualKeyValidation
         Return pGetDateVal
     End Function
 
-    Public Function GetLicense(ByVal pDateKey As String) As Long
+    Public Function GetLicense(ByVal pDateKey As String) As Long Implements ILSKeyValidation.GetLicense
         Dim lOver As String = String.Empty
         Dim lenProd As Long
         Dim x As Integer
@@ -488,7 +488,7 @@ Public Class OMNewPerpetualKeyValidation
         Return lKey
     End Function
 
-    Public Function GetVersion(ByVal pDateKey As String) As Integer
+    Public Function GetVersion(ByVal pDateKey As String) As Integer Implements ILSKeyValidation.GetVersion
         Dim lOver As String = String.Empty
         Dim lenProd As Long
         Dim x As Integer
@@ -579,7 +579,7 @@ Public Class OMNewPerpetualKeyValidation
 
     End Function
 
-    Public Function CheckExpired(pRegID As String) As Boolean
+    Public Function CheckExpired(pRegID As String) As Boolean Implements ILSKeyValidation.CheckExpired
         Return False
     End Function
 

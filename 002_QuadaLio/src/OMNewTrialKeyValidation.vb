@@ -16,25 +16,25 @@ Public Class OMNewTrialKeyValidation
 
 #Region "Property ..."
 
-    Public Property ErrorMessage As String = String.Empty
-    Public Property AlertMessage As String = String.Empty
+    Public Property ErrorMessage As String = String.Empty Implements ILSKeyValidation.ErrorMessage
+    Public Property AlertMessage As String = String.Empty Implements ILSKeyValidation.AlertMessage
 
-    Public Property RemainingDays As Long
+    Public Property RemainingDays As Long Implements ILSKeyValidation.RemainingDays
 
-    Public Property BuildDate As DateTime
+    Public Property BuildDate As DateTime Implements ILSKeyValidation.BuildDate
 
-    Public Property IsExpired As Boolean
+    Public Property IsExpired As Boolean Implements ILSKeyValidation.IsExpired
         Get
         End Get
         Set(value As Boolean)
         End Set
     End Property
 
-    Public Property StartDate As DateTime
-    Public Property EndDate As DateTime
-    Public Property Licences As Long
-    Public Property PurchaseID As Long
-    Public Property Version As Integer
+    Public Property StartDate As DateTime Implements ILSKeyValidation.StartDate
+    Public Property EndDate As DateTime Implements ILSKeyValidation.EndDate
+    Public Property Licences As Long Implements ILSKeyValidation.Licences
+    Public Property PurchaseID As Long Implements ILSKeyValidation.PurchaseID
+    Public Property Version As Integer Implements ILSKeyValidation.Version
 #End Region
     Sub New(ByVal pRegId As String)
 
