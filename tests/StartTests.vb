@@ -7,7 +7,7 @@ Public Class StartTests
     <Fact>
     Public Sub ManagerOpensOnConfigurationPageWithTrialText()
         Dim log = Path.Combine(TestEnv.ProgramDir, "QuadaLio.log")
-        Using f As New Main()
+        Using f As New QuadaLio.Main()
             f.Show()
             Application.DoEvents()
             Assert.Equal("Trial Plan, 30 Days Remaining.", f.tStrip.Items("ToolStripLSProStatus").Text)

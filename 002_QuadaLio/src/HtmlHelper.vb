@@ -77,7 +77,8 @@ Public Class HtmlHelper
         Catch ex As Exception
             Func.AppendFile("GetUserImage", ex)
         End Try
-        If photo Is Nothing Then photo = My.Resources.Male_online
+        Dim isOwnPhoto As Boolean = photo IsNot Nothing
+        If Not isOwnPhoto Then photo = My.Resources.Male_online
         Dim html As String
         Using bmp As New Bitmap(24, 24)
             Using g As Graphics = Graphics.FromImage(bmp)
@@ -86,6 +87,7 @@ Public Class HtmlHelper
             End Using
             html = String.Format("<img class='userimg' src='{0}' width='24' height='24' align='{1}' />", EmbedImageToSourcePath(bmp, "user.png"), align)
         End Using
+        If isOwnPhoto Then photo.Dispose()
         SyncLock _lock
             _userImages(key) = html
         End SyncLock

@@ -1,0 +1,12 @@
+Namespace OM.OMLSDB.Provider
+
+    Public Enum ProviderEnum
+        SQLite
+        SQLiteWithCE
+        MySQL
+        SQLServer
+        SQLCe
+        MSSql
+    End Enum
+
+End Namespace
