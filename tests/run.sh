@@ -3,13 +3,13 @@
 # Prints "N passed, N failed" and exits non-zero when a test fails.
 set -uo pipefail
 cd "$(dirname "$0")/.."
-dotnet build tests/Tests.vbproj -nologo -v q 2>&1 | grep -E "error|Warn.*[1-9]|Elapsed" ; [ "${PIPESTATUS[0]}" = 0 ] || { echo "0 passed, 1 failed"; exit 1; }
+dotnet build tests/Tests.vbproj -nologo -v q 2>&1 | grep -E " error |Elapsed" ; [ "${PIPESTATUS[0]}" = 0 ] || { echo "0 passed, 1 failed"; exit 1; }
 run=$(mktemp -d /tmp/quadalio-tests.XXXXXX)
 cp -r bin/. "$run/"
-export MONO_IOMAP=all
+# A fresh machine: the manager keeps its machine-wide registry values (Mono keeps them in files) in the run folder.
+export MONO_IOMAP=all MONO_REGISTRY_PATH="$run/registry"
 (cd "$run" && xvfb-run -a mono xunit.console.exe Tests.dll -parallel none -noshadow -xml results.xml) | tee "$run/output.txt"
 passed=$(grep -o 'result="Pass"' "$run/results.xml" 2>/dev/null | wc -l)
-failed=$(grep -cE 'result="Fail"' "$run/results.xml" 2>/dev/null || true)
 total=$(grep -oE 'total="[0-9]+"' "$run/results.xml" 2>/dev/null | head -1 | grep -oE '[0-9]+')
 failed=$(( ${total:-0} - passed ))
 [ -f "$run/results.xml" ] || failed=1
