@@ -1,12 +1,12 @@
 Imports System.DirectoryServices
-Imports Newtonsoft.Json
+Imports OM.OMLSDB.DTO
 
 ''' <summary>
 ''' "Sync with Active Directory": reads the people of the directory named by the option LDAPHOSTNAME
 ''' (under the ADOU container when set, with the ADUserName/ADPassword login when ADWithLogin is
-''' set) and hands them to the link server, which adds or updates the users (command "updatead",
-''' Arg2 = the users as JSON, Arg3 = "sync"). The group of a user is the attribute chosen in
-''' ADDepartment (department, physicalDeliveryOfficeName, or the user's domain).
+''' set) and adds them to the database, or updates the user of the same login name. The department
+''' of a user is the attribute chosen in ADDepartment (department, physicalDeliveryOfficeName, or
+''' the user's domain); a department not there yet is added.
 ''' </summary>
 Public Class ADHelper
 
@@ -31,11 +31,12 @@ Public Class ADHelper
             Dim baseDN As String = getValue("ADOU")
             If String.IsNullOrEmpty(baseDN) Then baseDN = GetNamingContext(host, userName, password)
 
-            Dim users As New List(Of ImportUser)
+            Dim groups As List(Of Group) = gLS.GetGroups(COMPANY_ID)
+            Dim users As New List(Of User)(gLS.GetUserList(COMPANY_ID))
             Using root As New DirectoryEntry(String.Format("LDAP://{0}/{1}", host, baseDN), userName, password)
                 Using searcher As New DirectorySearcher(root, "(objectClass=person)")
                     searcher.PageSize = 500
-                    For Each name As String In {"sAMAccountName", "uid", "displayName", "cn", "mail", "mobile", "telephoneNumber", "title", "distinguishedName", groupAttribute}
+                    For Each name As String In {"sAMAccountName", "uid", "displayName", "cn", "mobile", "telephoneNumber", "distinguishedName", groupAttribute}
                         searcher.PropertiesToLoad.Add(name)
                     Next
                     Using results As SearchResultCollection = searcher.FindAll()
@@ -43,30 +44,41 @@ Public Class ADHelper
                             Dim login As String = FirstOf(r, "sAMAccountName", "uid")
                             ' Computer accounts (Active Directory) end with "$".
                             If String.IsNullOrEmpty(login) OrElse login.EndsWith("$") Then Continue For
-                            Dim domain As String = GetDomain(FirstOf(r, "distinguishedName"), r.Path)
-                            users.Add(New ImportUser With {
-                                .LoginName = login,
-                                .DisplayName = If(FirstOf(r, "displayName", "cn"), login),
-                                .Email = FirstOf(r, "mail"),
-                                .Phone = FirstOf(r, "mobile", "telephoneNumber"),
-                                .Title = FirstOf(r, "title"),
-                                .GroupName = If(groupAttribute.Equals("Domain", StringComparison.OrdinalIgnoreCase), domain, FirstOf(r, groupAttribute)),
-                                .IsActiveDirectoryUser = True,
-                                .ADDomainName = domain})
+                            Dim u As User = users.FirstOrDefault(Function(x) String.Equals(x.LoginName, login, StringComparison.OrdinalIgnoreCase))
+                            If u Is Nothing Then
+                                u = New User With {.LoginName = login, .Gender = "M", .Role = "U", .Active = True}
+                                users.Add(u)
+                            End If
+                            u.DisplayName = If(FirstOf(r, "displayName", "cn"), login)
+                            u.MobilePhone = If(FirstOf(r, "mobile", "telephoneNumber"), u.MobilePhone)
+                            Dim groupName As String = If(groupAttribute.Equals("Domain", StringComparison.OrdinalIgnoreCase), GetDomain(FirstOf(r, "distinguishedName"), r.Path), FirstOf(r, groupAttribute))
+                            If Not String.IsNullOrEmpty(groupName) Then u.GroupId = GetGroupID(groups, groupName)
+                            If u.UserID = 0 Then
+                                gLS.AddUser(COMPANY_ID, u)
+                            Else
+                                gLS.UpdateUser(u)
+                            End If
+                            WebAPIClient.UpdateUser(CStr(u.UserID))
                         Next
                     End Using
                 End Using
             End Using
-
-            Dim reply As String = WebAPIClient.AccessApi(WebApiType.UpdateActiveDirectory, COMPANY_ID, JsonConvert.SerializeObject(users), "sync", threadCall:=False)
-            If reply Is Nothing Then
-                MsgBox(String.Format("{0} directory users were read, but the server could not be reached.", users.Count), MsgBoxStyle.Exclamation, "Server Manager")
-            End If
         Catch ex As Exception
             Func.AppendFile("SyncWithAD", ex)
             MsgBox("Active Directory sync failed: " & ex.Message, MsgBoxStyle.Exclamation, "Server Manager")
         End Try
     End Sub
+
+    ''' <summary>The department of this name (any case), added when there is none.</summary>
+    Private Shared Function GetGroupID(ByVal groups As List(Of Group), ByVal name As String) As Long
+        Dim g As Group = groups.FirstOrDefault(Function(x) String.Equals(x.GroupName, name, StringComparison.OrdinalIgnoreCase))
+        If g Is Nothing Then
+            g = New Group With {.CompanyID = COMPANY_ID, .GroupName = name, .RemoteDesktop = True, .VoiceChat = True, .VideoChat = True}
+            gLS.AddGroup(g)
+            groups.Add(g)
+        End If
+        Return g.GroupID
+    End Function
 
     Private Shared Function FirstOf(ByVal r As SearchResult, ByVal ParamArray names As String()) As String
         For Each name As String In names

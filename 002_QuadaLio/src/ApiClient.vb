@@ -7,7 +7,8 @@ Imports Newtonsoft.Json
 ''' Sends manager commands to the link server's web API at http://localhost:&lt;WebAPIPort&gt;/:
 ''' POST api/authenticate with AuthenticationMember (JSON) answers an AuthStatus with a token;
 ''' POST api/command with AccessApiArgs (JSON), the token in an "Authorization: Bearer" header,
-''' answers the reply text. Undelivered commands are kept for MissingSend as with SocketClient.
+''' answers the reply text. The token is asked for before the first command. Undelivered commands
+''' are kept for MissingSend as with SocketClient.
 ''' </summary>
 Public Class ApiClient
     Implements IClient
@@ -39,9 +40,12 @@ Public Class ApiClient
 
     Public Function Send(ByVal apiArgs As AccessApiArgs) As String Implements IClient.Send
         Try
+            If String.IsNullOrEmpty(_token) Then Connect()
             Return Post("api/command", JsonConvert.SerializeObject(apiArgs))
-        Catch ex As WebException When ex.Response Is Nothing
-            ' The web API is not running: kept for MissingSend.
+        Catch ex As WebException When ex.Response Is Nothing OrElse CType(ex.Response, HttpWebResponse).StatusCode = HttpStatusCode.Unauthorized
+            ' The web API is not running, or no longer knows the token (it restarted): kept for
+            ' MissingSend, which asks for a new token first.
+            _token = Nothing
             SocketClient.KeepMissing(apiArgs)
         Catch ex As Exception
             Func.AppendFile("ApiClient.Send " & apiArgs.Type, ex)

@@ -45,14 +45,14 @@ Partial Class ApiSSLControl
         Me.lnkCertificate.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lnkCertificate.Location = New System.Drawing.Point(180, 11)
         Me.lnkCertificate.Name = "lnkCertificate"
-        Me.lnkCertificate.Size = New System.Drawing.Size(330, 17)
+        Me.lnkCertificate.Size = New System.Drawing.Size(250, 17)
         Me.lnkCertificate.TabIndex = 1
         Me.lnkCertificate.TabStop = True
         Me.lnkCertificate.Text = "Select certificate"
         '
         'btnSave
         '
-        Me.btnSave.Location = New System.Drawing.Point(520, 7)
+        Me.btnSave.Location = New System.Drawing.Point(440, 7)
         Me.btnSave.Name = "btnSave"
         Me.btnSave.Size = New System.Drawing.Size(75, 24)
         Me.btnSave.TabIndex = 2
@@ -66,7 +66,7 @@ Partial Class ApiSSLControl
         Me.lblError.ForeColor = System.Drawing.Color.Firebrick
         Me.lblError.Location = New System.Drawing.Point(8, 36)
         Me.lblError.Name = "lblError"
-        Me.lblError.Size = New System.Drawing.Size(587, 17)
+        Me.lblError.Size = New System.Drawing.Size(507, 17)
         Me.lblError.TabIndex = 3
         '
         'ApiSSLControl
@@ -79,7 +79,7 @@ Partial Class ApiSSLControl
         Me.Controls.Add(Me.lnkCertificate)
         Me.Controls.Add(Me.chkSSL)
         Me.Name = "ApiSSLControl"
-        Me.Size = New System.Drawing.Size(610, 58)
+        Me.Size = New System.Drawing.Size(530, 58)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

@@ -64,10 +64,8 @@ Public Class CSConnection
           ResetConnectionTimeoutCount()
           CSCON.Authenticated = True
           _CSStatus = "Connected"
-          If _csTimer IsNot Nothing Then
-            _csTimer.Stop()
-            _csTimer.Enabled = False
-          End If
+          ' A pending retry is dropped (and cleared, so the next disconnect can schedule one).
+          CSTimerStop()
           WebAPIClient.GetServerStatus()
           gMain.ResetRefreshTimerInterval(1)
           CSNoOperationTimerStart()
@@ -87,6 +85,8 @@ Public Class CSConnection
             CSTimerStart()
           End If
       End Select
+      ' Shown in the main window's status strip ("Chat Server Connection: ...").
+      If gMain IsNot Nothing AndAlso Not gMain.IsDisposed Then gMain.SetCSStatus(gMain, _CSStatus)
     Catch ex As Exception
       AppendFile("ContactServer_StatusChange: " & ex.Message)
       If ex.StackTrace IsNot Nothing Then

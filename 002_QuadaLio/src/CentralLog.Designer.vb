@@ -30,8 +30,10 @@ Partial Class CentralLog
         Me.dtpFrom = New System.Windows.Forms.DateTimePicker()
         Me.lblDateSep = New System.Windows.Forms.Label()
         Me.dtpTo = New System.Windows.Forms.DateTimePicker()
+        Me.cboOrder = New System.Windows.Forms.ComboBox()
         Me.chkFilesOnly = New System.Windows.Forms.CheckBox()
         Me.btnGo = New System.Windows.Forms.Button()
+        Me.btnPrint = New System.Windows.Forms.Button()
         Me.webChat = New System.Windows.Forms.WebBrowser()
         Me.pnlTop.SuspendLayout()
         Me.SuspendLayout()
@@ -39,8 +41,10 @@ Partial Class CentralLog
         'pnlTop
         '
         Me.pnlTop.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.pnlTop.Controls.Add(Me.btnPrint)
         Me.pnlTop.Controls.Add(Me.btnGo)
         Me.pnlTop.Controls.Add(Me.chkFilesOnly)
+        Me.pnlTop.Controls.Add(Me.cboOrder)
         Me.pnlTop.Controls.Add(Me.dtpTo)
         Me.pnlTop.Controls.Add(Me.lblDateSep)
         Me.pnlTop.Controls.Add(Me.dtpFrom)
@@ -119,25 +123,45 @@ Partial Class CentralLog
         Me.dtpTo.Size = New System.Drawing.Size(105, 23)
         Me.dtpTo.TabIndex = 6
         '
+        'cboOrder
+        '
+        Me.cboOrder.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboOrder.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cboOrder.Items.AddRange(New Object() {"Newest first", "Oldest first"})
+        Me.cboOrder.Location = New System.Drawing.Point(456, 8)
+        Me.cboOrder.Name = "cboOrder"
+        Me.cboOrder.Size = New System.Drawing.Size(105, 23)
+        Me.cboOrder.TabIndex = 7
+        '
         'chkFilesOnly
         '
         Me.chkFilesOnly.AutoSize = True
         Me.chkFilesOnly.Font = New System.Drawing.Font("Segoe UI", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.chkFilesOnly.Location = New System.Drawing.Point(700, 42)
+        Me.chkFilesOnly.Location = New System.Drawing.Point(580, 10)
         Me.chkFilesOnly.Name = "chkFilesOnly"
         Me.chkFilesOnly.Size = New System.Drawing.Size(76, 19)
-        Me.chkFilesOnly.TabIndex = 7
+        Me.chkFilesOnly.TabIndex = 8
         Me.chkFilesOnly.Text = "Files only"
         Me.chkFilesOnly.UseVisualStyleBackColor = True
         '
         'btnGo
         '
-        Me.btnGo.Location = New System.Drawing.Point(790, 40)
+        Me.btnGo.Location = New System.Drawing.Point(700, 40)
         Me.btnGo.Name = "btnGo"
         Me.btnGo.Size = New System.Drawing.Size(60, 24)
-        Me.btnGo.TabIndex = 8
+        Me.btnGo.TabIndex = 9
         Me.btnGo.Text = "Go"
         Me.btnGo.UseVisualStyleBackColor = True
+        '
+        'btnPrint
+        '
+        Me.btnPrint.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnPrint.Location = New System.Drawing.Point(904, 8)
+        Me.btnPrint.Name = "btnPrint"
+        Me.btnPrint.Size = New System.Drawing.Size(68, 24)
+        Me.btnPrint.TabIndex = 10
+        Me.btnPrint.Text = "Print"
+        Me.btnPrint.UseVisualStyleBackColor = True
         '
         'webChat
         '
@@ -148,7 +172,7 @@ Partial Class CentralLog
         Me.webChat.MinimumSize = New System.Drawing.Size(20, 20)
         Me.webChat.Name = "webChat"
         Me.webChat.Size = New System.Drawing.Size(984, 487)
-        Me.webChat.TabIndex = 9
+        Me.webChat.TabIndex = 11
         '
         'CentralLog
         '
@@ -175,7 +199,9 @@ Partial Class CentralLog
     Friend WithEvents dtpFrom As System.Windows.Forms.DateTimePicker
     Friend WithEvents lblDateSep As System.Windows.Forms.Label
     Friend WithEvents dtpTo As System.Windows.Forms.DateTimePicker
+    Friend WithEvents cboOrder As System.Windows.Forms.ComboBox
     Friend WithEvents chkFilesOnly As System.Windows.Forms.CheckBox
     Friend WithEvents btnGo As System.Windows.Forms.Button
+    Friend WithEvents btnPrint As System.Windows.Forms.Button
     Friend WithEvents webChat As System.Windows.Forms.WebBrowser
 End Class

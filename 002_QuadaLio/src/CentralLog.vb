@@ -16,7 +16,11 @@ Public Class CentralLog
     Private ReadOnly _isSingleUser As Boolean
 
     Private _viewLog As ViewLog
-    Private ReadOnly _body As New StringBuilder
+    ''' <summary>
+    ''' The page's body as given to the browser (the tests read it: the browser has no engine under Mono).
+    ''' </summary>
+    Friend ReadOnly _body As New StringBuilder
+    Private _printPending As Boolean
     Private _room As ChatRoom
     Private _users() As User
 
@@ -49,6 +53,7 @@ Public Class CentralLog
             webChat.ObjectForScripting = New ChatScriptHelper(Me)
             dtpFrom.Value = Date.Today.AddDays(-7)
             dtpTo.Value = Date.Today
+            cboOrder.SelectedIndex = 0
             LoadFilters()
             ShowLog()
         Catch ex As Exception
@@ -80,7 +85,8 @@ Public Class CentralLog
         Else
             lblTitle.Text = "Chat History"
             BindCombo(cboUser, others)
-            BindCombo(cboWith, others)
+            ' A list of its own: combos bound to one list share its position.
+            BindCombo(cboWith, others.ToList())
         End If
     End Sub
 
@@ -95,9 +101,22 @@ Public Class CentralLog
     End Sub
 
     ''' <summary>
+    ''' Shows the whole range without "load more" and prints it once the browser has loaded it.
+    ''' </summary>
+    Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
+        ShowLog(True)
+    End Sub
+
+    Private Sub webChat_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles webChat.DocumentCompleted
+        If Not _printPending Then Return
+        _printPending = False
+        webChat.ShowPrintDialog()
+    End Sub
+
+    ''' <summary>
     ''' Starts a new search with the chosen filters and shows its first page.
     ''' </summary>
-    Private Sub ShowLog()
+    Private Sub ShowLog(Optional ByVal isPrint As Boolean = False)
         Try
             Cursor = Cursors.WaitCursor
             _body.Clear()
@@ -113,9 +132,10 @@ Public Class CentralLog
             End If
 
             _viewLog = New ViewLog(Me)
-            ' Newest first: each "load more" then brings the earlier messages, and ViewLog resumes
-            ' from the day the page stopped at.
-            _viewLog.IsDescendingOrder = True
+            ' Newest first: the days from the newest, each "load more" bringing the earlier ones;
+            ' ViewLog resumes from the day the page stopped at.
+            _viewLog.IsDescendingOrder = cboOrder.SelectedIndex = 0
+            _viewLog.IsPrintLog = isPrint
             _startDate = dtpFrom.Value.Date
             _endDate = dtpTo.Value.Date.AddDays(1).AddSeconds(-1)
             _filesOnly = chkFilesOnly.Checked
@@ -125,12 +145,13 @@ Public Class CentralLog
                 Long.TryParse(CStr(cboUser.SelectedValue), _userID)
                 Long.TryParse(CStr(cboWith.SelectedValue), _childUserID)
             End If
-            _day = dtpTo.Value.Date
+            _day = If(_viewLog.IsDescendingOrder, dtpTo.Value.Date, dtpFrom.Value.Date)
             _userIndex = 0
 
             LoadNextPage()
             _body.Append(_viewLog.GetLogList())
             If _body.Length = 0 Then _body.Append("<div class='nolog'>No chat history in the selected period.</div>")
+            _printPending = isPrint
             RenderDocument()
         Catch ex As Exception
             Func.AppendFile("ShowLog", ex)
@@ -149,17 +170,17 @@ Public Class CentralLog
         ElseIf _userID > 0 Then
             _viewLog.AppendLog(_startDate, _endDate, _userID, _filesOnly, False, _childUserID)
         Else
-            ' All users: day by day from the newest, and on each day user by user under one date
-            ' header. ViewLog ends a page after a user whose messages filled it; the next page
+            ' All users: day by day in the chosen order, and on each day user by user under one
+            ' date header. ViewLog ends a page after a user whose messages filled it; the next page
             ' goes on with the next user of that day.
-            Do While _day >= _startDate
+            Do While _day >= _startDate AndAlso _day <= _endDate
                 If _userIndex = 0 Then _viewLog.IsNewDate = True
                 Do While _userIndex < _users.Length
                     Dim uid As Long = _users(_userIndex).UserID
                     _userIndex += 1
                     If Not _viewLog.AppendLog(_day, _day.AddDays(1).AddSeconds(-1), uid, _filesOnly, True, _childUserID) Then Return
                 Loop
-                _day = _day.AddDays(-1)
+                _day = _day.AddDays(If(_viewLog.IsDescendingOrder, -1, 1))
                 _userIndex = 0
             Loop
         End If

@@ -49,8 +49,9 @@ Public Class ChatLogReport
             Dim row As New ChatLogReportDetails With {.Key = CStr(u.UserID), .Name = u.DisplayName, .UserID = u.UserID}
             Dim partners As New Dictionary(Of String, ChatLogReportDetails)
             For Each log As CsvLogDetails In logs
-                ' Reactions, votes, edits and deletions refer to a message already counted.
-                If log.IsReactedMessage = "1" OrElse log.IsVotedMessage = "1" OrElse log.IsEdit = "1" OrElse log.IsDelete = "1" Then Continue For
+                ' Reactions, votes, edits and deletions refer to a message already counted; a group
+                ' chat's subject row is no message.
+                If log.IsReactedMessage = "1" OrElse log.IsVotedMessage = "1" OrElse log.IsEdit = "1" OrElse log.IsDelete = "1" OrElse log.IsGroupChatSubject = "1" Then Continue For
                 ' UserID is the other side of the message: the receiver of a sent one, the sender
                 ' of a received one. Group chats are counted under their group key.
                 Dim key As String = If(log.IsGroupChat = "1" AndAlso Not String.IsNullOrEmpty(log.GroupChatKey), log.GroupChatKey, log.UserID)
@@ -113,7 +114,7 @@ Public Class ChatLogReport
 
     Private Sub lnkExport_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkExport.LinkClicked
         Try
-            If _rows.Count = 0 Then
+            If lstReport.Items.Count = 0 Then
                 MsgBox("There is nothing to export.")
                 Return
             End If
@@ -121,11 +122,14 @@ Public Class ChatLogReport
                 If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
                 Dim sb As New StringBuilder
                 sb.AppendLine("""User"",""With"",""Sent"",""Received"",""Files""")
-                For Each r As ChatLogReportDetails In _rows
-                    AppendCsvRow(sb, r.Name, String.Empty, r)
-                    For Each c As ChatLogReportDetails In _children(r.UserID)
-                        AppendCsvRow(sb, r.Name, c.Name, c)
-                    Next
+                ' The rows as the grid shows them, a user's partners under the user when opened.
+                For Each li As ListViewItem In lstReport.Items
+                    Dim d As ChatLogReportDetails = CType(li.Tag, ChatLogReportDetails)
+                    If d.IsChild Then
+                        AppendCsvRow(sb, _rows.First(Function(r) r.UserID = d.UserID).Name, d.Name, d)
+                    Else
+                        AppendCsvRow(sb, d.Name, String.Empty, d)
+                    End If
                 Next
                 File.WriteAllText(dlg.FileName, sb.ToString(), Encoding.UTF8)
             End Using

@@ -20,14 +20,14 @@ Public NotInheritable Class ChatScriptHelper
 
     Public Sub OpenURL(url As String)
         If IsWebLink(url) Then
-            Process.Start(url)
+            Process.Start(ToStartTarget(url))
         End If
     End Sub
     Public Sub DownloadFile(url As String, fileAvailable As String)
         ' The flag arrives as text, so "True" and "TRUE" both count as available.
         If fileAvailable.ToLower = "true" Then
             If IsWebLink(url) Then
-                Process.Start(url)
+                Process.Start(ToStartTarget(url))
             End If
         Else
             MsgBox("File does not exits!")
@@ -90,8 +90,17 @@ Public NotInheritable Class ChatScriptHelper
 
     Private Shared Function IsWebLink(url As String) As Boolean
         Dim parsed As Uri = Nothing
-        ' Only absolute http, https and mailto links reach Process.Start.
+        ' Only absolute http, https and mailto links, and the file:/// links ViewLog writes for the
+        ' log's attachments, reach Process.Start.
         If String.IsNullOrEmpty(url) OrElse Not Uri.TryCreate(url, UriKind.Absolute, parsed) Then Return False
-        Return parsed.Scheme = Uri.UriSchemeHttp OrElse parsed.Scheme = Uri.UriSchemeHttps OrElse parsed.Scheme = Uri.UriSchemeMailto
+        Return parsed.Scheme = Uri.UriSchemeHttp OrElse parsed.Scheme = Uri.UriSchemeHttps OrElse parsed.Scheme = Uri.UriSchemeMailto OrElse parsed.IsFile
+    End Function
+
+    ''' <summary>
+    ''' A file link is started by its local path, which the shell opens with the file's program.
+    ''' </summary>
+    Private Shared Function ToStartTarget(url As String) As String
+        Dim parsed As New Uri(url)
+        Return If(parsed.IsFile, parsed.LocalPath, url)
     End Function
 End Class

@@ -197,7 +197,7 @@ Public Class DailyReport
                     _isDone = True
                 End If
                 If Not _isDone Then
-                    If sDate < earliestItem AndAlso eDate > earliestItem Then
+                    If sDate < earliestItem AndAlso eDate >= earliestItem Then
                         eDate = earliestItem.AddDays(-1)
                     End If
                 End If
@@ -626,8 +626,6 @@ Public Class DailyReport
                     lines = line.Split(",")
                     fieldCount = lines.Length
                     ' A line that fails to parse is skipped, e.g. one with fewer than four fields.
-                    ' A line with exactly six fields reads lines(6) out of range and is skipped
-                    ' too.
                     Try
                         i += 1
                         state = New UserStatus
@@ -636,7 +634,7 @@ Public Class DailyReport
                         state.DisplayName = CsvLog.ReadReplaceData(lines(2))
                         state.Status = CsvLog.ReadReplaceData(lines(3))
                         ' Field 4 is the network name, matched by name to a configured IP range.
-                        ' Fields 5 and 6 are the device and the mobile flag.
+                        ' Field 5 is the device, and the last field the mobile flag.
                         If fieldCount > 4 Then
                             state.NetworkName = CsvLog.ReadReplaceData(lines(4))
                             Dim network As IPRange = networks.FirstOrDefault(Function(n) n.Name = state.NetworkName)
@@ -646,7 +644,7 @@ Public Class DailyReport
 
                             If fieldCount > 5 Then
                                 state.DeviceID = CsvLog.ReadReplaceData(lines(5))
-                                state.IsMobile = OM.OMCommon.Func.CBitToBoolean(CsvLog.ReadReplaceData(lines(6)))
+                                state.IsMobile = OM.OMCommon.Func.CBitToBoolean(CsvLog.ReadReplaceData(lines(fieldCount - 1)))
                             End If
                         End If
 

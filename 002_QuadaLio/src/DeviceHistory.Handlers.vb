@@ -8,6 +8,21 @@ Imports mshtml
 ''' </summary>
 Partial Class DeviceHistory
 
+    ''' <summary>
+    ''' The device list's HTML as written to the page body. Without a browser engine (Mono: Document
+    ''' stays Nothing) it is kept only here.
+    ''' </summary>
+    Friend DevicesHtml As String = String.Empty
+
+    ''' <summary>Replaces the page body with html (the first page), or appends html to it.</summary>
+    Private Sub SetDevicesHtml(ByVal html As String, ByVal append As Boolean)
+        DevicesHtml = If(append, DevicesHtml, String.Empty) & html
+        If webDevices.Document Is Nothing Then Return
+        With webDevices.Document.Body
+            .InnerHtml = If(append, .InnerHtml, String.Empty) & html
+        End With
+    End Sub
+
     Private Sub AddDeviceHandlers()
         Try
             If webDevices.Document Is Nothing Then Return

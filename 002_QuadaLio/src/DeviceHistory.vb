@@ -362,11 +362,9 @@ Public Class DeviceHistory
                     lblPrintLog.Visible = True
                 End If
 
-                webDevices.Document.Body.InnerHtml = sbHtml.ToString()
+                SetDevicesHtml(sbHtml.ToString(), False)
             Else
-                With webDevices.Document.Body
-                    .InnerHtml = .InnerHtml + sbHtml.ToString()
-                End With
+                SetDevicesHtml(sbHtml.ToString(), True)
             End If
         Catch ex As Exception
             Func.AppendFile(ex)

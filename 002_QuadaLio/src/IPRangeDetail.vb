@@ -155,7 +155,7 @@ Public Class IPRangeDetail
                 End If
             End If
 
-            lblDelete.Tag = String.Empty
+            lblAdd.Tag = String.Empty
             HideDelete()
         Catch ex As Exception
             AppendFile(ex)

@@ -79,7 +79,7 @@ Public Class IPRangeRemoteDetail
                                         .Name = lblName.Text,
                                         .Value = String.Empty,
                                         .UserType = GetUserType(),
-                                        .Type = "R",
+                                        .Type = "O",
                                         .NetworkID = networkID,
                                         .UpdatedDate = Now}
             ' The returned ID is stored back before saving users, so a new entry's users attach to

@@ -111,6 +111,7 @@ Partial Public Class Main
             BeginInvoke(CType(Sub()
                                   ToggleServerFeaturesControls(ServerLatest)
                                   ToggleClientFeaturesControls(ClientLatest)
+                                  LoadVersions(ServerClientVersion, ServerLatest, ClientLatest)
                               End Sub, MethodInvoker))
             CertificateHelper.UpdateAppleCertificate(companyName, lsKey)
         Catch ex As Exception

@@ -47,11 +47,12 @@ Partial Public Class Main
             m_services(1, 2) = "VoIP of Output Messenger handles Voice, Video Chat & Desktop Sharing"
             m_services(1, 4) = "VoipServer\tt5prosvc.exe"
 
-            PHOTO_PATH = Path.Combine(appPath, String.Format("Client\Profile\Photos\{0}", COMPANY_ID))
+            PHOTO_PATH = Path.Combine(appPath, "Client", "Profile", "Photos", CStr(COMPANY_ID))
             PHOTO_SMALL_PATH = Path.Combine(PHOTO_PATH, "Small")
             CHATROOM_PHOTO_PATH = Path.Combine(PHOTO_PATH, "ChatRoom")
             CHATROOM_PHOTO_SMALL_PATH = Path.Combine(CHATROOM_PHOTO_PATH, "Small")
             OFFLINE_PATH = Path.Combine(appPath, "OfflineMessages")
+            TEMP_PATH = Path.GetTempPath()
             PLUGIN_PATH = Path.Combine(appPath, "Plugins")
 
             ' This must run after PLUGIN_PATH is assigned, because the MySQL recovery batch path
@@ -85,6 +86,7 @@ Partial Public Class Main
 
                     ' Items are selected one by one and never deselected. So each stop call runs
                     ' with every item selected so far still selected.
+                    LoadServices(False)
                     For Each item In lstView.Items
 
                         Dim lvi As ListViewItem = DirectCast(item, ListViewItem)

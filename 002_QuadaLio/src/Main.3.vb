@@ -129,7 +129,7 @@ Partial Public Class Main
         End Try
     End Sub
 
-    Private Sub SetCSStatus(ByVal frm As Main, ByVal text As String)
+    Friend Sub SetCSStatus(ByVal frm As Main, ByVal text As String)
         Try
             If frm.InvokeRequired Then
                 ' Invoke blocks a background caller until the UI thread has applied the text.
@@ -633,6 +633,10 @@ Partial Public Class Main
             ' has only one parent.
             pnlUsers.Controls.Add(lstView)
             pnlUsers.Controls.Add(pnlServiceHeader)
+            ' .NET's Add sends a control that is already a child to the back (it docks first); Mono's
+            ' leaves it in place, so that is done here.
+            lstView.SendToBack()
+            pnlServiceHeader.SendToBack()
             pnlUsers.Controls.Add(lblAddNew)
             With lblAddNew
                 .SuspendLayout()

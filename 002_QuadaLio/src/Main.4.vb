@@ -108,7 +108,7 @@ Partial Public Class Main
                     outputService.StartMySQLServer()
                 End If
 
-                If apache = True Then
+                If obo = True Then
                     outputService.StartOboServer()
                 End If
 
@@ -435,6 +435,8 @@ Partial Public Class Main
 
             pnlSearchUsers.Visible = True
             pnlUsers.Controls.Add(pnlSearchUsers)
+            ' Mono's Controls.Add leaves a present child in place, so it is sent back (docked after the header) here.
+            pnlSearchUsers.SendToBack()
 
             ' Room view defaults: sorted by RoomName ascending, first page.
             _UserSortName = "RoomName"

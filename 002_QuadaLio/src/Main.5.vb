@@ -40,6 +40,7 @@ Partial Public Class Main
                 .Text = "Edit API"
                 If .ShowDialog(Me) = DialogResult.OK Then
                     lstView.SelectedItems(0).Text = .txtName.Text
+                    lstView.SelectedItems(0).SubItems(1).Text = .txtAPIkey.Text
                 End If
             End With
         Catch ex As Exception
@@ -135,6 +136,8 @@ Partial Public Class Main
             pnlDepartmentSearch.Visible = False
             pnlSearchUsers.Visible = True
             pnlUsers.Controls.Add(pnlSearchUsers)
+            ' Mono's Controls.Add leaves a present child in place, so it is sent back (docked after the header) here.
+            pnlSearchUsers.SendToBack()
 
 
             ' Sort and page state are shared with the user view, so opening departments always

@@ -188,6 +188,8 @@ Partial Public Class Main
             ' Adding the search panel to pnlUsers moves it there from whatever container held it
             ' before.
             Me.pnlUsers.Controls.Add(Me.pnlSearchUsers)
+            ' Mono's Controls.Add leaves a present child in place, so it is sent back (docked after the header) here.
+            Me.pnlSearchUsers.SendToBack()
 
             ' Opening the users panel always resets sorting to DisplayName ascending and paging to
             ' page 1.

@@ -405,7 +405,7 @@ Partial Public Class Main
 
 #Region "Constructors"
     Private Sub ContentsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ContentsToolStripMenuItem.Click
-        Process.Start("https://help.example/configuring-server-using-server-manager/")
+        OpenLink("https://help.example/configuring-server-using-server-manager/")
     End Sub
     Public Sub New()
         InitializeComponent()

@@ -60,7 +60,7 @@ Partial Public Class Main
             Dim stServerName As String = "localhost"
             stServerName = ConfigOpt.GetOption("WebIP", stServerName)
             url = url.Replace("[servername]", stServerName)
-            Process.Start(url)
+            OpenLink(url)
         Catch ex As Exception
             Func.AppendFile(ex)
         End Try

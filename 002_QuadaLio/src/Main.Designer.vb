@@ -447,7 +447,8 @@ Partial Class Main
         Me.NewToolStripMenuItem.Image = Global.QuadaLio.My.Resources.Resources.file_32
         Me.NewToolStripMenuItem.ImageTransparentColor = System.Drawing.Color.Black
         Me.NewToolStripMenuItem.Name = "NewToolStripMenuItem"
-        Me.NewToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.N), System.Windows.Forms.Keys)
+        ' Shown only: Ctrl+N goes to Main_KeyDown (Mono's menu would take it for this submenu item and do nothing).
+        Me.NewToolStripMenuItem.ShortcutKeyDisplayString = "Ctrl+N"
         Me.NewToolStripMenuItem.Size = New System.Drawing.Size(223, 22)
         Me.NewToolStripMenuItem.Text = "&New"
         'mnuFileNewGroup

@@ -7,6 +7,23 @@ Imports mshtml
 ''' </summary>
 Partial Class NotesDetail
 
+    Private _noteHtml As String = "details"
+
+    ''' <summary>
+    ''' The note's HTML: the page body's, or without a browser engine (Mono: Document stays
+    ''' Nothing) the text kept here, so a note is loaded and saved with its text unchanged.
+    ''' </summary>
+    Private Property NoteHtml As String
+        Get
+            If webNote.Document Is Nothing Then Return _noteHtml
+            Return webNote.Document.Body.InnerHtml
+        End Get
+        Set(value As String)
+            _noteHtml = value
+            If webNote.Document IsNot Nothing Then webNote.Document.Body.InnerHtml = value
+        End Set
+    End Property
+
     Private Sub LoadWebbrowser()
         Try
             BrowserDocumentWrite()

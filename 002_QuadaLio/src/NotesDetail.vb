@@ -108,11 +108,13 @@ Public Class NotesDetail
                 notes = gLS.GetNote(Me.NoteID)
                 If Not notes Is Nothing Then
                     Me.txtSubject.TBox.Text = notes.Title
-                    Me.webNote.Document.Body.InnerHtml = notes.Description
+                    NoteHtml = notes.Description
                     notesUser = notes.NotesUserList
 
                 End If
-                If String.IsNullOrEmpty(webNote.Document.Body.InnerText) Then
+                If webNote.Document Is Nothing Then
+                    ' No browser engine (Mono): the text is kept as it is, without the hint.
+                ElseIf String.IsNullOrEmpty(webNote.Document.Body.InnerText) Then
                     Me.webNote.Document.Body.InnerText = "details"
                     Me.webNote.Document.ExecCommand("ForeColor", False, System.Drawing.ColorTranslator.ToHtml(System.Drawing.Color.LightGray))
                 Else
@@ -311,7 +313,7 @@ Public Class NotesDetail
                 notes.CompanyID = COMPANY_ID
                 notes.NoteID = Me.NoteID
                 notes.Title = Me.txtSubject.TBox.Text
-                notes.Description = Me.webNote.Document.Body.InnerHtml
+                notes.Description = NoteHtml
 
                 If notes.Description = "details" Then notes.Description = String.Empty
                 notes.LastModifiedBy = ADMIN_USER_ID

@@ -74,6 +74,10 @@ Public Class OMNewAnnualKeyValidation
         Dim vStrTypeAr As String()
         Dim vStrCountAr As String()
 
+        ' The key table is hidden content and may be empty: then no key can be checked, and
+        ' IsRegistrationValid refuses every key.
+        If String.IsNullOrEmpty(My.Resources.Annual) Then Return
+
         'choose Token by using name length
 
         vInt32 = pCompanyName.Trim().Length Mod 6I

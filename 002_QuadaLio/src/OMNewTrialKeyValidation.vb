@@ -37,6 +37,9 @@ Public Class OMNewTrialKeyValidation
     Public Property Version As Integer Implements ILSKeyValidation.Version
 #End Region
     Sub New(ByVal pRegId As String)
+        ' The key table is hidden content and may be empty: then no key can be checked, and
+        ' IsRegistrationValid refuses every key.
+        If String.IsNullOrEmpty(My.Resources.Resources.Trial) Then Return
 
         Dim t = Split(My.Resources.Resources.Trial, "^^")
 

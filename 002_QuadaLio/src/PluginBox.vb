@@ -745,9 +745,8 @@ Public Class PluginBox
     End Sub
 
     Private Sub lnkURL_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkURL.LinkClicked
-        ' In .NET Framework, Process.Start with a URL opens it through the shell's default
-        ' handler.
-        Process.Start(PluginInfo.URL)
+        ' OpenLink hands the URL to the desktop's opener (Process.Start with a URL throws under Mono).
+        OpenLink(PluginInfo.URL)
     End Sub
 
     Private Sub PluginBox_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed

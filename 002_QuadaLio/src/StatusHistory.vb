@@ -191,6 +191,7 @@ Public Class StatusHistory
             dgvStatusHistory.Rows.Clear()
 
             _statusHistories = gLS.GetUserStatusHistory(userIDs, status, sDate, eDate)
+            Dim isBreakFile As Boolean = False
             If _statusHistories.Count > 0 Then
                 ' Stored records are trusted from their earliest day onward, so log files are read
                 ' only for earlier days. For example, with a range from the 1st to the 7th and the
@@ -199,19 +200,18 @@ Public Class StatusHistory
                 ' the whole range.
                 Dim minDate As Date = (Aggregate s As DTO.UserStatus In _statusHistories Into Min(s.StatusDate)).Value
                 minDate = minDate.Date
-                Dim isBreakFile As Boolean = False
                 If minDate <= sDate Then
                     isBreakFile = True
                 End If
                 If Not isBreakFile Then
-                    If sDate < minDate AndAlso eDate > minDate Then
+                    If sDate < minDate AndAlso eDate >= minDate Then
                         eDate = minDate.AddDays(-1)
                     End If
                 End If
             End If
 
             'Join from file
-            LoadStatusHistoryFromFiles(userIDs, sDate, eDate, status)
+            If Not isBreakFile Then LoadStatusHistoryFromFiles(userIDs, sDate, eDate, status)
 
             ' Stored and file rows are merged here, ordered by name and then newest first. Tab 0
             ' and the first grid page both take their network from the first row of this order.
@@ -478,6 +478,7 @@ Public Class StatusHistory
                 Return
             End If
             _networkID = networkID
+            dgvStatusHistory.Rows.Clear()
             LoadStatusHistoryToGrid(networkID)
         Catch ex As Exception
             AppendFile(ex)

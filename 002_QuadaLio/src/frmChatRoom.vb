@@ -163,6 +163,8 @@ Public Class frmChatRoom
                         With CType(dgvGroupusers(0, rowIdx), TextAndImageCell)
                             .Image = GetRoleImage(cu.Role, ua.Gender)
                             .UserId = cu.UserID
+                            .UserKey = ua.UserKey
+                            .Gender = ua.Gender
                             .Role = cu.Role
                         End With
                     End If
@@ -374,9 +376,10 @@ Public Class frmChatRoom
             For Each item As DataGridViewRow In dgvGUsers.SelectedRows
                 ' The row is removed from the source grid before being added to the other, because
                 ' a DataGridView row can belong to only one grid at a time. After Add, item.Index
-                ' is its index in dgvGroupusers.
-                dgvGUsers.Rows.Remove(item)
+                ' is its index in dgvGroupusers. It is unselected first: Mono refuses that on a row
+                ' in no grid.
                 item.Selected = False
+                dgvGUsers.Rows.Remove(item)
                 dgvGroupusers.Rows.Add(item)
                 ' Newly added users always start as members ("M").
                 SetRoleToListItem(item.Index, "M")

@@ -26,6 +26,8 @@ Partial Class frmClientSettings
         Me.chkRemoteDesktop = New System.Windows.Forms.CheckBox()
         Me.chkVoiceChat = New System.Windows.Forms.CheckBox()
         Me.chkVideoChat = New System.Windows.Forms.CheckBox()
+        Me.lnkVoiceSettings = New System.Windows.Forms.LinkLabel()
+        Me.lnkHideOffline = New System.Windows.Forms.LinkLabel()
         Me.btnOk = New System.Windows.Forms.Button()
         Me.btnCancel = New System.Windows.Forms.Button()
         Me.SuspendLayout()
@@ -68,22 +70,42 @@ Partial Class frmClientSettings
         Me.chkVideoChat.Text = "Video Chat"
         Me.chkVideoChat.UseVisualStyleBackColor = True
         '
+        'lnkVoiceSettings
+        '
+        Me.lnkVoiceSettings.AutoSize = True
+        Me.lnkVoiceSettings.Location = New System.Drawing.Point(19, 140)
+        Me.lnkVoiceSettings.Name = "lnkVoiceSettings"
+        Me.lnkVoiceSettings.Size = New System.Drawing.Size(140, 15)
+        Me.lnkVoiceSettings.TabIndex = 4
+        Me.lnkVoiceSettings.TabStop = True
+        Me.lnkVoiceSettings.Text = "Voice chat codec settings..."
+        '
+        'lnkHideOffline
+        '
+        Me.lnkHideOffline.AutoSize = True
+        Me.lnkHideOffline.Location = New System.Drawing.Point(19, 164)
+        Me.lnkHideOffline.Name = "lnkHideOffline"
+        Me.lnkHideOffline.Size = New System.Drawing.Size(170, 15)
+        Me.lnkHideOffline.TabIndex = 5
+        Me.lnkHideOffline.TabStop = True
+        Me.lnkHideOffline.Text = "Hide users when offline..."
+        '
         'btnOk
         '
-        Me.btnOk.Location = New System.Drawing.Point(162, 146)
+        Me.btnOk.Location = New System.Drawing.Point(162, 196)
         Me.btnOk.Name = "btnOk"
         Me.btnOk.Size = New System.Drawing.Size(75, 25)
-        Me.btnOk.TabIndex = 4
+        Me.btnOk.TabIndex = 6
         Me.btnOk.Text = "OK"
         Me.btnOk.UseVisualStyleBackColor = True
         '
         'btnCancel
         '
         Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.btnCancel.Location = New System.Drawing.Point(243, 146)
+        Me.btnCancel.Location = New System.Drawing.Point(243, 196)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(75, 25)
-        Me.btnCancel.TabIndex = 5
+        Me.btnCancel.TabIndex = 7
         Me.btnCancel.Text = "Cancel"
         Me.btnCancel.UseVisualStyleBackColor = True
         '
@@ -93,9 +115,11 @@ Partial Class frmClientSettings
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 15.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(334, 186)
+        Me.ClientSize = New System.Drawing.Size(334, 236)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOk)
+        Me.Controls.Add(Me.lnkHideOffline)
+        Me.Controls.Add(Me.lnkVoiceSettings)
         Me.Controls.Add(Me.chkVideoChat)
         Me.Controls.Add(Me.chkVoiceChat)
         Me.Controls.Add(Me.chkRemoteDesktop)
@@ -117,6 +141,8 @@ Partial Class frmClientSettings
     Friend WithEvents chkRemoteDesktop As System.Windows.Forms.CheckBox
     Friend WithEvents chkVoiceChat As System.Windows.Forms.CheckBox
     Friend WithEvents chkVideoChat As System.Windows.Forms.CheckBox
+    Friend WithEvents lnkVoiceSettings As System.Windows.Forms.LinkLabel
+    Friend WithEvents lnkHideOffline As System.Windows.Forms.LinkLabel
     Friend WithEvents btnOk As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
 End Class

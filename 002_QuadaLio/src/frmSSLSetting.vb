@@ -4,7 +4,8 @@ Imports OM.OMLSDB.DTO
 ''' IsCancel.
 ''' </summary>
 Public Class frmSSLSetting
-    Private _IsCancel As Boolean
+    ' Starts as Cancel: only Save clears it, so closing with the title-bar X counts as Cancel.
+    Private _IsCancel As Boolean = True
     Public Property IsCancel() As Boolean
         Get
             Return _IsCancel

@@ -22,6 +22,7 @@ Partial Class frmUser
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Me.lblDisplayName = New System.Windows.Forms.Label()
         Me.txtDisplayName = New System.Windows.Forms.TextBox()
         Me.lblLoginname = New System.Windows.Forms.Label()
@@ -34,6 +35,8 @@ Partial Class frmUser
         Me.chkManager = New System.Windows.Forms.CheckBox()
         Me.btnOk = New System.Windows.Forms.Button()
         Me.btnCancel = New System.Windows.Forms.Button()
+        Me.errP = New System.Windows.Forms.ErrorProvider(Me.components)
+        CType(Me.errP, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'lblDisplayName
@@ -143,6 +146,10 @@ Partial Class frmUser
         Me.btnCancel.Text = "Cancel"
         Me.btnCancel.UseVisualStyleBackColor = True
         '
+        'errP
+        '
+        Me.errP.ContainerControl = Me
+        '
         'frmUser
         '
         Me.AcceptButton = Me.btnOk
@@ -170,6 +177,7 @@ Partial Class frmUser
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "User"
+        CType(Me.errP, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -187,4 +195,5 @@ Partial Class frmUser
     Friend WithEvents chkManager As System.Windows.Forms.CheckBox
     Friend WithEvents btnOk As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents errP As System.Windows.Forms.ErrorProvider
 End Class

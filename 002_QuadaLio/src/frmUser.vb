@@ -59,17 +59,14 @@ Public Class frmUser
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Empty names get the "Required!" mark as in the department dialog; the dialog stays open.
+    ''' </summary>
     Private Function IsValid() As Boolean
-        If txtDisplayName.Text.Trim.Length = 0 Then
-            MsgBox("Display Name is required!")
-            txtDisplayName.Focus()
-            Return False
-        End If
-        If txtLoginname.Text.Trim.Length = 0 Then
-            MsgBox("Login Name is required!")
-            txtLoginname.Focus()
-            Return False
-        End If
+        For Each txt As TextBox In {txtDisplayName, txtLoginname}
+            errP.SetError(txt, If(txt.Text.Trim.Length = 0, "Required!", ""))
+        Next
+        If txtDisplayName.Text.Trim.Length = 0 OrElse txtLoginname.Text.Trim.Length = 0 Then Return False
         Dim login As String = txtLoginname.Text.Trim
         If gLS.GetUserList(COMPANY_ID).Any(Function(u) u.UserID <> UserID AndAlso String.Equals(u.LoginName, login, StringComparison.OrdinalIgnoreCase)) Then
             MsgBox("Login Name already exists!")

@@ -158,7 +158,8 @@ Module modCommon
     Public Sub OpenLink(ByVal url As String)
         Try
             If String.IsNullOrEmpty(url) Then Exit Sub
-            Process.Start(url)
+            ' Mono (since 6.6) no longer passes a URL to the desktop's opener itself.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", url) Else Process.Start(url)
 
         Catch ex As Exception
             Func.AppendFile(ex)

@@ -89,7 +89,13 @@ Namespace ServiceControl
             Dim p As Process = LiveProcess(name)
             If p IsNot Nothing Then
                 Process.Start("kill", p.Id.ToString()).WaitForExit()
-                If Not p.WaitForExit(20000) Then p.Kill()
+                ' Mono's WaitForExit does not wait for a process that another program started (the
+                ' manager run with "uninstall" stops the service a former run started), so it polls.
+                Dim deadline As Date = Now.AddSeconds(20)
+                While Not p.HasExited AndAlso Now < deadline
+                    Threading.Thread.Sleep(100)
+                End While
+                If Not p.HasExited Then p.Kill()
             End If
             File.Delete(FileOf(name, ".pid"))
         End Sub

@@ -86,13 +86,12 @@ Namespace OM.OMLSDB
 #Region "Networks"
 
         ''' <summary>
-        ''' Adds the network when r.IPRangeID is 0, otherwise updates it (its Type stays as created,
-        ''' so the "O" entry keeps its place); returns its ID.
+        ''' Adds the network when r.IPRangeID is 0, otherwise updates it; returns its ID.
         ''' </summary>
         Public Function AddIPRange(ByVal r As IPRange) As Long
             Dim args As Object() = {r.CompanyID, r.Name, r.Value, r.UserType, r.NetworkID, r.UpdatedDate, r.Type, r.IPRangeID}
             If r.IPRangeID > 0 Then
-                Exec("UPDATE IPRanges SET CompanyID = @p0, Name = @p1, Value = @p2, UserType = @p3, NetworkID = @p4, UpdatedDate = @p5 WHERE IPRangeID = @p7", args)
+                Exec("UPDATE IPRanges SET CompanyID = @p0, Name = @p1, Value = @p2, UserType = @p3, NetworkID = @p4, UpdatedDate = @p5, Type = @p6 WHERE IPRangeID = @p7", args)
                 Return r.IPRangeID
             End If
             Return Insert("INSERT INTO IPRanges (CompanyID, Name, Value, UserType, NetworkID, UpdatedDate, Type) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)", args.Take(7).ToArray())

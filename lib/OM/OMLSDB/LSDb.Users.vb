@@ -9,11 +9,17 @@ Namespace OM.OMLSDB
 
 #Region "Users"
 
-        Private Const UserColumns As String = "u.UserID, u.UserKey, u.LoginName, u.DisplayName, u.Gender, u.GroupID, g.GroupName, u.Role, u.MobilePhone, " &
+        ''' <summary>A user without department reads GroupID 0, as the reports' department filters expect.</summary>
+        Private Const UserColumns As String = "u.UserID, u.UserKey, u.LoginName, u.DisplayName, u.Gender, IFNULL(u.GroupID, 0) AS GroupID, g.GroupName, u.Role, u.MobilePhone, " &
             "u.Active, u.LastLoggedIn, u.RemoteUserID, u.IsManagerForAll, u.CustomDepartments "
         Private Const UserFrom As String = "FROM Users u LEFT JOIN UserGroups g ON g.GroupID = u.GroupID "
 
+        ''' <summary>
+        ''' The user, or Nothing. ID 0 is the administrator working in the manager (ADMIN_USER_ID),
+        ''' who has no row and no department limits.
+        ''' </summary>
         Public Function GetUser(ByVal userID As Long) As User
+            If userID = 0 Then Return New User()
             Return Query(Of User)("SELECT " & UserColumns & UserFrom & "WHERE u.UserID = @p0", userID).FirstOrDefault()
         End Function
 
@@ -85,10 +91,10 @@ Namespace OM.OMLSDB
             Exec("UPDATE Users SET Active = 0")
         End Sub
 
-        ''' <summary>Sets LastLoggedIn from the status lines of the daily status files not imported yet.</summary>
+        ''' <summary>Sets LastLoggedIn from the status lines of the daily status files.</summary>
         Public Sub UpdateLastLoggedInFromFile()
             If Not Directory.Exists(StatusFolder()) Then Return
-            For Each f As String In Directory.GetFiles(StatusFolder(), "*.csv").Concat(Directory.GetFiles(StatusFolder(), "*.csv.import"))
+            For Each f As String In Directory.GetFiles(StatusFolder(), "*.csv")
                 UpdateLastLoggedIn(ReadStatusFile(f))
             Next
         End Sub
@@ -130,19 +136,23 @@ Namespace OM.OMLSDB
         End Function
 
         ''' <summary>
-        ''' Moves the daily status files into UserStatus: each file is renamed to ".import" first (so
-        ''' the server starts a new file for later lines), imported, and deleted. The reports read
-        ''' the table, and the files only for days before the earliest stored one.
+        ''' Copies the lines of the daily status files that are later than the latest stored status
+        ''' into UserStatus (from today's file on when none is stored); the files stay as the server
+        ''' wrote them. So the table holds whole days from its first copy on, and the reports read
+        ''' the files only for the days before the earliest stored one.
         ''' </summary>
         Public Sub AddUserStatusFromFile()
             If Not Directory.Exists(StatusFolder()) Then Return
-            For Each f As String In Directory.GetFiles(StatusFolder(), "*.csv")
-                If Not File.Exists(f & ".import") Then File.Move(f, f & ".import")
-            Next
+            Dim latest As Object = Scalar("SELECT MAX(StatusDate) FROM UserStatus")
+            Dim since As Date = If(latest Is Nothing, Now.Date, CDate(ConvertTo(latest, GetType(Date))))
+            ' Lines of the latest stored second may be stored already.
+            Dim stored As List(Of String) = Query(Of UserStatus)("SELECT UserID, Status FROM UserStatus WHERE StatusDate = @p0", since).Select(Function(s) s.UserID & s.Status).ToList()
             Dim networks As List(Of IPRange) = Query(Of IPRange)("SELECT Name, NetworkID FROM IPRanges")
-            For Each f As String In Directory.GetFiles(StatusFolder(), "*.csv.import")
+            For Each f As String In Directory.GetFiles(StatusFolder(), "*.csv")
+                Dim day As Date
+                If Not Date.TryParseExact(Path.GetFileNameWithoutExtension(f), "yyyyMMdd", CultureInfo.InvariantCulture, DateTimeStyles.None, day) OrElse day < since.Date Then Continue For
                 Try
-                    Dim states As List(Of UserStatus) = ReadStatusFile(f)
+                    Dim states As List(Of UserStatus) = ReadStatusFile(f).Where(Function(s) s.StatusDate.Value > since OrElse (s.StatusDate.Value = since AndAlso Not stored.Contains(s.UserID & s.Status))).ToList()
                     For Each s As UserStatus In states
                         Dim n As IPRange = networks.FirstOrDefault(Function(r) r.Name = s.NetworkName)
                         If n IsNot Nothing Then s.NetworkID = n.NetworkID
@@ -150,7 +160,6 @@ Namespace OM.OMLSDB
                     ExecBatch("INSERT INTO UserStatus (UserID, StatusDate, DisplayName, Status, NetworkID, NetworkName, DeviceID, IsMobile) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7)",
                               states.Select(Function(s) New Object() {s.UserID, s.StatusDate, s.DisplayName, s.Status, s.NetworkID, s.NetworkName, s.DeviceID, s.IsMobile}))
                     UpdateLastLoggedIn(states)
-                    File.Delete(f)
                 Catch ex As Exception
                     OM.OMCommon.Func.AppendFile("AddUserStatusFromFile " & f, ex)
                 End Try
@@ -158,20 +167,24 @@ Namespace OM.OMLSDB
         End Sub
 
         ''' <summary>
-        ''' Reads the lines "UserID,StatusDate,DisplayName,Status[,Network[,DeviceID,IsMobile]]" of a
+        ''' Reads the lines "UserID,StatusDate,DisplayName,Status[,Network[,DeviceID],IsMobile]" of a
         ''' status file (fields may be quoted, commas written as "&amp;#44;"); bad lines are skipped.
+        ''' The server may be writing the file, so it is read shared. IsMobile is the last field, as
+        ''' the work-time report reads it.
         ''' </summary>
         Private Shared Function ReadStatusFile(ByVal path As String) As List(Of UserStatus)
             Dim list As New List(Of UserStatus)
-            For Each line As String In File.ReadAllLines(path)
+            For Each line As String In New OM.FileReader.ReverseLineReader(path).Reverse()
                 Dim f As String() = line.Split(","c).Select(Function(x) x.Trim(""""c).Replace("&#44;", ",").Replace("&#38;", "&")).ToArray()
                 Dim d As Date
                 If f.Length < 4 OrElse Not IsNumeric(f(0)) OrElse Not (Date.TryParseExact(f(1), "yyyyMMddHHmmss", CultureInfo.InvariantCulture, DateTimeStyles.None, d) OrElse
                         Date.TryParse(f(1), CultureInfo.InvariantCulture, DateTimeStyles.None, d)) Then Continue For
                 Dim s As New UserStatus With {.UserID = CLng(f(0)), .StatusDate = d, .DisplayName = f(2), .Status = f(3)}
                 If f.Length > 4 Then s.NetworkName = f(4)
-                If f.Length > 5 Then s.DeviceID = f(5)
-                If f.Length > 6 Then s.IsMobile = f(6) = "1" OrElse String.Equals(f(6), "True", StringComparison.OrdinalIgnoreCase)
+                If f.Length > 5 Then
+                    s.DeviceID = f(5)
+                    s.IsMobile = OM.OMCommon.Func.CBitToBoolean(f(f.Length - 1))
+                End If
                 list.Add(s)
             Next
             Return list

@@ -25,7 +25,7 @@ Namespace OM.OMLSDB
             CreateSchema(ConnectionString)
         End Sub
 
-        ''' <summary>MySQL; an empty port means the server's default.</summary>
+        ''' <summary>MySQL (its missing tables are created); an empty port means the server's default.</summary>
         Public Sub New(ByVal host As String, ByVal port As String, ByVal dbName As String, ByVal user As String, ByVal pwd As String)
             _provider = Provider.ProviderEnum.MySQL
             Dim b As New DbConnectionStringBuilder()
@@ -35,6 +35,7 @@ Namespace OM.OMLSDB
             b("Uid") = user
             b("Pwd") = pwd
             ConnectionString = b.ConnectionString
+            CreateSchema(ConnectionString, _provider)
         End Sub
 
         ''' <summary>SQL Server; connString is the server (data source) name.</summary>
@@ -74,6 +75,8 @@ Namespace OM.OMLSDB
             End Select
             cn.ConnectionString = connString
             cn.Open()
+            ' An ID of 0 is kept as given (the first company has ID 0), as SQLite does.
+            If provider = OMLSDB.Provider.ProviderEnum.MySQL Then Command(cn, "SET SESSION sql_mode = CONCAT(@@sql_mode, ',NO_AUTO_VALUE_ON_ZERO')", New Object() {}).ExecuteNonQuery()
             Return cn
         End Function
 
@@ -211,10 +214,10 @@ Namespace OM.OMLSDB
             "Plugins", "APIKeys", "DriveFiles"}
 
         ''' <summary>
-        ''' Creates the missing tables of a SQLite database, the first company and the network entry
-        ''' for all other networks (Type "O", all users) that the network list always shows.
+        ''' Creates the missing tables of a SQLite (or MySQL) database, the first company and the network
+        ''' entry for all other networks (Type "O", all users) that the network list always shows.
         ''' </summary>
-        Friend Shared Sub CreateSchema(ByVal sqliteConnString As String)
+        Friend Shared Sub CreateSchema(ByVal connString As String, Optional ByVal provider As Provider.ProviderEnum = OMLSDB.Provider.ProviderEnum.SQLite)
             Const ddl As String = "
 CREATE TABLE IF NOT EXISTS Companies (CompanyID INTEGER PRIMARY KEY AUTOINCREMENT, CompanyName TEXT, LinkserverRegistrationID TEXT);
 CREATE TABLE IF NOT EXISTS Settings (SettingID INTEGER PRIMARY KEY AUTOINCREMENT, CompanyID INTEGER, Type TEXT, BigType TEXT, SubKey TEXT, Value TEXT);
@@ -247,7 +250,12 @@ INSERT INTO Companies (CompanyID, CompanyName) SELECT 0, NULL WHERE NOT EXISTS (
 INSERT INTO IPRanges (CompanyID, Name, Value, Type, UserType, NetworkID, UpdatedDate)
   SELECT MIN(CompanyID), 'Other Networks', '', 'O', 'A', 1, datetime('now', 'localtime') FROM Companies
   WHERE NOT EXISTS (SELECT 1 FROM IPRanges WHERE Type = 'O');"
-            Using cn = OpenConnection(OMLSDB.Provider.ProviderEnum.SQLite, sqliteConnString), cmd = Command(cn, ddl, New Object() {})
+            Dim sql As String = ddl
+            If provider = OMLSDB.Provider.ProviderEnum.MySQL Then
+                sql = ddl.Replace("INTEGER PRIMARY KEY AUTOINCREMENT", "BIGINT PRIMARY KEY AUTO_INCREMENT").Replace(" COLLATE NOCASE", "").
+                    Replace("(StatusDate)", "(StatusDate(19))").Replace("datetime('now', 'localtime')", "NOW()")
+            End If
+            Using cn = OpenConnection(provider, connString), cmd = Command(cn, sql, New Object() {})
                 cmd.ExecuteNonQuery()
             End Using
         End Sub
