@@ -146,10 +146,11 @@ Public Class ChatRoomApiTests
         Dim f = StartManager()
         Dim prefix = Unique("Room")
         Dim ann = AddUser(Unique("Ann")), ben = AddUser(Unique("Ben"))
-        Dim a = AddRoom(prefix & "A", False, Tuple.Create(ann, "O"), Tuple.Create(ben, "M"))
+        Dim rooms As New List(Of ChatRoom) From {AddRoom(prefix & "A", False, Tuple.Create(ann, "O"), Tuple.Create(ben, "M"))}
         For i As Integer = 1 To 10
-            AddRoom(prefix & "B" & i.ToString("00"), False, Tuple.Create(ben, "M"))
+            rooms.Add(AddRoom(prefix & "B" & i.ToString("00"), False, Tuple.Create(ben, "M")))
         Next
+        Dim a = rooms(0)
         Dim lp = gLS.GetSettings(COMPANY_ID, "LP")
         Dim logs = Path.Combine(Path.GetTempPath(), Unique("logs"))
         Dim roomLogs = Path.Combine(logs, CStr(COMPANY_ID), a.RoomKey)
@@ -172,6 +173,9 @@ Public Class ChatRoomApiTests
             Assert.Equal({prefix & "B10", "", "1", ""}, f.lstView.Items.Cast(Of ListViewItem).Single().SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray())
         Finally
             gLS.SaveSettings(COMPANY_ID, "LP", If(lp Is Nothing, "", lp.Value), Nothing, Nothing)
+            ' Other tests look for their rooms on the first page of the default size.
+            rooms.ForEach(Sub(r) gLS.DeleteChatRoomByRoomId(r.ChatRoomID, COMPANY_ID))
+            f.cboUserRows.Text = "50"
             f.Close()
         End Try
     End Sub
@@ -276,6 +280,7 @@ Public Class ChatRoomApiTests
         Dim f = StartManager()
         Dim ann = AddUser(Unique("Ann")), ben = AddUser(Unique("Ben"))
         Dim room = AddRoom(Unique("Exp"), False, Tuple.Create(ann, "O"), Tuple.Create(ben, "M"))
+        Dim bare = gLS.AddChatRoom(New ChatRoom With {.CompanyID = COMPANY_ID, .RoomName = Unique("Bare"), .RoomKey = Unique("k")})
         OpenRooms(f, room.RoomName)
         Dim csv = Path.Combine(Path.GetTempPath(), Unique("rooms") & ".csv")
         OnNextFileDialog(csv)
@@ -284,6 +289,7 @@ Public Class ChatRoomApiTests
         Assert.Equal("Chat Room Name,Owner,Members Count,Last Updated,Members", lines(0))
         Dim members = String.Join(", ", {ann.DisplayName, ben.DisplayName}.OrderBy(Function(n) n, StringComparer.OrdinalIgnoreCase))
         Assert.Contains(String.Format("""{0}"",""{1}"",""2"",""2020-01-02"",""{2}""", room.RoomName, ann.DisplayName, members), lines)
+        Assert.Contains(String.Format("""{0}"","""",""0"",""{1:yyyy-MM-dd}"",""""", bare.RoomName, Today), lines)
         Assert.Equal(gLS.GetChatRoomsCount() + 2, lines.Length)
         f.Close()
     End Sub

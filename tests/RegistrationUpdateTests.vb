@@ -18,34 +18,24 @@ Public Class RegistrationUpdateTests
     Implements IDisposable
 
     Private Const Server As String = "OutputMessengerServer"
-    ''' <summary>Every message box of a test is answered, so a failure can't leave one waiting.</summary>
-    Private ReadOnly _boxes As New MessageBoxes()
+    ''' <summary>The texts of the message boxes a test met: each is answered, so none is left waiting.</summary>
+    Private ReadOnly _boxes As New List(Of String)
+    Private ReadOnly _tm As New System.Windows.Forms.Timer With {.Interval = 50}
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _boxes.Dispose()
+    Public Sub New()
+        AddHandler _tm.Tick, Sub()
+                                 For Each b In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm" AndAlso x.Tag Is Nothing).ToList()
+                                     b.Tag = "answered"
+                                     _boxes.Add(CStr(b.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(b)))
+                                     b.DialogResult = DialogResult.OK
+                                 Next
+                             End Sub
+        _tm.Start()
     End Sub
 
-    ''' <summary>Answers every message box that opens while it lives and keeps their texts.</summary>
-    Private Class MessageBoxes
-        Implements IDisposable
-        Public ReadOnly Texts As New List(Of String)
-        Private ReadOnly _tm As New System.Windows.Forms.Timer With {.Interval = 50}
-
-        Public Sub New()
-            AddHandler _tm.Tick, Sub()
-                                     For Each b In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm" AndAlso x.Tag Is Nothing).ToList()
-                                         b.Tag = "answered"
-                                         Texts.Add(CStr(b.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(b)))
-                                         b.DialogResult = DialogResult.OK
-                                     Next
-                                 End Sub
-            _tm.Start()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _tm.Dispose()
-        End Sub
-    End Class
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _tm.Dispose()
+    End Sub
 
     ''' <summary>A click on a label or link, as the mouse gives it.</summary>
     Private Shared Sub Click(ByVal c As Control)
@@ -215,7 +205,7 @@ Public Class RegistrationUpdateTests
             f.LinkServerToolStripMenuItem.PerformClick()
             f.txtLSRegID.Text = "OMS-1234-5678"
             Click(f.btnSave)
-            WaitFor(Function() _boxes.Texts.Contains("Company Name is required!"), "the message")
+            Assert.Contains("Company Name is required!", _boxes)
             Assert.True(ServiceControlManager.IsInstalled(Server))
 
             f.txtCompanyName.Text = "Refused " & Guid.NewGuid().ToString("N")
@@ -250,7 +240,7 @@ Public Class RegistrationUpdateTests
             f.LinkServerToolStripMenuItem.PerformClick()
             f.txtCompanyName.Text = name
             Click(f.btnSave)
-            WaitFor(Function() _boxes.Texts.Count > 0, "the restart message")
+            Assert.Contains(RestartLinkServerMsg, _boxes)
             CloseManager(f)
             Assert.Equal(0, COMPANY_ID)
             Assert.Equal(name, gLS.GetDefaultCompany(COMPANY_ID).CompanyName)

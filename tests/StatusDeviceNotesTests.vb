@@ -120,7 +120,7 @@ Public Class StatusDeviceNotesTests
         Raise(s.lblExport, "OnClick", EventArgs.Empty)
         Dim lines = File.ReadAllLines(csv).Where(Function(l) l <> "").ToArray()
         Assert.Equal("""Date"",""User"",""Status"",""Network""", lines(0))
-        Assert.Equal(19, lines.Distinct().Count())
+        Assert.Equal({19, 19}, {lines.Length, lines.Distinct().Count()})
         Assert.Contains(String.Format("""{0}"",""{1}"",""Lunch"",""{2}""", Day(2, "12:00"), d.NameA, d.Net), lines)
         Assert.Contains(String.Format("""{0}"",""{1}"",""Idle"",""{2}""", Day(2, "11:00"), d.NameB, d.Other), lines)
         ' Without networks there are no tabs and the grid's rows are written.
@@ -128,11 +128,12 @@ Public Class StatusDeviceNotesTests
         Try
             Raise(s.btnGo, "OnClick", EventArgs.Empty)
             Assert.False(s.tabStatusHistory.Visible)
+            csv = Path.Combine(Path.GetTempPath(), Unique("status") & ".csv")
             OnNextSaveDialog(csv)
             Raise(s.lblExport, "OnClick", EventArgs.Empty)
             lines = File.ReadAllLines(csv).Where(Function(l) l <> "").ToArray()
-            Assert.Equal(19, lines.Distinct().Count())
-            Assert.Equal(String.Format("""{0}"",""{1}"",""Offline""", Day(3, "17:30"), d.NameA), lines(8))
+            Assert.Equal({19, 19}, {lines.Length, lines.Distinct().Count()})
+            Assert.Equal(String.Format("""{0}"",""{1}"",""Online""", Day(3, "09:00"), d.NameA), lines(8))
         Finally
             ConfigOpt.SetOption("IPRange", True)
         End Try
@@ -269,32 +270,36 @@ Public Class StatusDeviceNotesTests
 
 #Region "Notes"
 
-    ''' <summary>Picks the user from the name's suggestion list, as typing and Enter do, sets the role and presses Add.</summary>
+    ''' <summary>Types the name, double-clicks its suggestion (when there is one), sets the role and presses Add.</summary>
     Private Shared Sub AddShareUser(ByVal n As NotesDetail, ByVal name As String, ByVal role As String)
+        n.tabNotes.SelectedIndex = 1
         n.txtUser.TBox.Text = name
-        Raise(n.txtUser.TBox, "OnPreviewKeyDown", New PreviewKeyDownEventArgs(Keys.Enter))
+        If n.dgvUsers.Rows.Count > 0 Then Raise(n.dgvUsers, "OnCellMouseDoubleClick", New DataGridViewCellMouseEventArgs(0, 0, 0, 0, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)))
         n.cboRole.CBox.Text = role
         Raise(n.lblAdd, "OnClick", EventArgs.Empty)
     End Sub
 
-    ''' <summary>Runs act with the manager's server commands going to a listener here; gives the first command line.</summary>
-    Private Shared Function ServerCommand(ByVal act As Action) As String
+    ''' <summary>Runs act with the manager's server commands going to a listener here; gives the first command line holding type.</summary>
+    Private Shared Function ServerCommand(ByVal act As Action, ByVal type As String) As String
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
         ConfigOpt.SetOption("WebAPIPort", CType(l.LocalEndpoint, IPEndPoint).Port)
         Try
             act()
-            Dim deadline = Now.AddSeconds(15)
-            While Not l.Pending() AndAlso Now < deadline
-                Pump(1)
-                Thread.Sleep(20)
+            Dim deadline = Now.AddSeconds(60)
+            While Now < deadline
+                If l.Pending() Then
+                    Using c = l.AcceptTcpClient(), s = c.GetStream()
+                        Dim line = New StreamReader(s).ReadLine()
+                        s.Write(Encoding.UTF8.GetBytes("ok" & vbLf), 0, 3)
+                        If line.Contains(type) Then Return line
+                    End Using
+                Else
+                    Pump(1)
+                    Thread.Sleep(20)
+                End If
             End While
-            If Not l.Pending() Then Return ""
-            Using c = l.AcceptTcpClient(), s = c.GetStream()
-                Dim line = New StreamReader(s).ReadLine()
-                s.Write(Encoding.UTF8.GetBytes("ok" & vbLf), 0, 3)
-                Return line
-            End Using
+            Return ""
         Finally
             l.Stop()
             ConfigOpt.SetOption("WebAPIPort", WEB_API_SERVER_PORT)
@@ -327,9 +332,9 @@ Public Class StatusDeviceNotesTests
                                             n.btnOk.PerformClick()
                                         End Sub)
                                         list.btnNew.PerformClick()
-                                    End Sub)
+                                    End Sub, "syncnotes")
         Assert.Equal({"Subject is required!", "User does not Exists!", "Atleast one owner must exists!"}, messages)
-        Assert.Contains("syncnotes", command)
+        Assert.Contains(String.Format("""Type"":""syncnotes"",""Arg1"":""{0}"",""Arg2"":""{1};{2}""", COMPANY_ID, reader, owner), command)
         Dim row = list.lstNotes.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = p & " plan")
         Assert.Equal({p & "Owner", "2"}, {row.SubItems(1).Text, row.SubItems(2).Text})
         Dim note = gLS.GetNote(CLng(row.Tag))

@@ -14,7 +14,7 @@ export MONO_IOMAP=all MONO_REGISTRY_PATH="$run/registry"
 export OM_SCM_DIR="$run/scm"
 # ... and its per-user registry values (window place, rows per page, screen password), which Mono keeps under $HOME.
 export HOME="$run/home"
-(cd "$run" && timeout 1500 xvfb-run -a mono xunit.console.exe Tests.dll -parallel none -noshadow -xml results.xml) | tee "$run/output.txt"
+(cd "$run" && timeout 1500 xvfb-run -a mono xunit.console.exe Tests.dll -parallel none -noshadow -verbose -xml results.xml) | tee "$run/output.txt"
 passed=$(grep -o 'result="Pass"' "$run/results.xml" 2>/dev/null | wc -l)
 total=$(grep -oE 'total="[0-9]+"' "$run/results.xml" 2>/dev/null | head -1 | grep -oE '[0-9]+')
 failed=$(( ${total:-0} - passed ))

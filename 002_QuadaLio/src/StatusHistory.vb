@@ -196,8 +196,8 @@ Public Class StatusHistory
                 ' Stored records are trusted from their earliest day onward, so log files are read
                 ' only for earlier days. For example, with a range from the 1st to the 7th and the
                 ' earliest stored record on the 4th, files are read for the 1st to the 3rd. If
-                ' nothing is stored, or the earliest record is on or before the start, files cover
-                ' the whole range.
+                ' nothing is stored, files cover the whole range; if the earliest record is on or
+                ' before the start, no file is read.
                 Dim minDate As Date = (Aggregate s As DTO.UserStatus In _statusHistories Into Min(s.StatusDate)).Value
                 minDate = minDate.Date
                 If minDate <= sDate Then

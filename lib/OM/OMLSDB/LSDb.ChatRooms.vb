@@ -11,9 +11,9 @@ Namespace OM.OMLSDB
         Private Const RoomColumns As String = "r.*, (SELECT COUNT(*) FROM ChatRoomUsers cu WHERE cu.ChatRoomID = r.ChatRoomID) AS UserCount, " &
             "(SELECT u.DisplayName FROM ChatRoomUsers cu JOIN Users u ON u.UserID = cu.UserID WHERE cu.ChatRoomID = r.ChatRoomID AND cu.Role = 'O' LIMIT 1) AS OwnerName"
 
-        ''' <summary>Adds the room when r.ChatRoomID is 0, otherwise updates it; returns the stored room.</summary>
+        ''' <summary>Adds the room when r.ChatRoomID is 0, otherwise updates it (UpdatedDate now when not given); returns the stored room.</summary>
         Public Function AddChatRoom(ByVal r As ChatRoom) As ChatRoom
-            Dim args As Object() = {r.CompanyID, r.RoomKey, r.RoomName, r.PhotoKey, r.UpdatedDate, r.AdminOnlyChat, r.LeaveRoom, r.ChatRoomID}
+            Dim args As Object() = {r.CompanyID, r.RoomKey, r.RoomName, r.PhotoKey, If(r.UpdatedDate, Now), r.AdminOnlyChat, r.LeaveRoom, r.ChatRoomID}
             Dim id As Long = r.ChatRoomID
             If id > 0 Then
                 Exec("UPDATE ChatRooms SET CompanyID = @p0, RoomKey = @p1, RoomName = @p2, PhotoKey = @p3, UpdatedDate = @p4, AdminOnlyChat = @p5, LeaveRoom = @p6 WHERE ChatRoomID = @p7", args)
