@@ -8,6 +8,8 @@
 '   New versions           the host's NewVersionAvailable notice for OM.Sample, kept until the next download.
 '   Config                 which services it needs (NeedApache, NeedMySQL, NeedObo), "API settings" asks the
 '                          host to open the default API, "Disable plugin"; kept in sample.ini.
+' Its notification module is a plugin of its own, OM.SampleNotice (stubs/SampleNoticePlugin): the manager's
+' list gives a plugin with a notification module neither Download nor Update now.
 Imports System.Drawing
 Imports System.IO
 Imports System.Xml.Linq
