@@ -21,13 +21,20 @@ Public Class OMProKeyValidation
     Public Sub New()
     End Sub
 
+    ''' <summary>The message its callers show for a refused key.</summary>
+    Protected Overridable ReadOnly Property RefusalMessage As String
+        Get
+            Return "Invalid Server Registration Key!"
+        End Get
+    End Property
+
     Public Function GetKey(pCompanyName As String, pStartDate As String, pEndDate As String, pLicences As Long, pPurchaseid As Long, pVersion As Integer) As String Implements ILSKeyValidation.GetKey
         Return String.Empty
     End Function
 
     Public Function IsRegistrationValid(pCompanyName As String, pRegId As String) As Boolean Implements ILSKeyValidation.IsRegistrationValid
         AlertMessage = String.Empty
-        ErrorMessage = "Invalid Server Registration Key!"
+        ErrorMessage = RefusalMessage
         Return False
     End Function
 
