@@ -12,30 +12,6 @@ Imports Timer = System.Windows.Forms.Timer
 ''' <summary>Chat rooms (list, add, edit, delete, export), API keys and the API's SSL, driven through the manager's window.</summary>
 Public Class ChatRoomApiTests
 
-    Private Shared Function Unique(ByVal prefix As String) As String
-        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
-
-    ''' <summary>Calls a control's protected On... method, as a click or key on it would.</summary>
-    Private Shared Sub Raise(ByVal target As Control, ByVal onMethod As String, ByVal e As EventArgs)
-        target.GetType().GetMethod(onMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
-        Pump()
-    End Sub
-
-    ''' <summary>Runs act on the next visible form whose type is named typeName (Mono's message and file dialogs).</summary>
-    Private Shared Function OnNext(ByVal typeName As String, ByVal act As Action(Of Form)) As Timer
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = typeName)
-                                If dlg Is Nothing Then Exit Sub
-                                tm.Stop()
-                                tm.Dispose()
-                                act(dlg)
-                            End Sub
-        tm.Start()
-        Return tm
-    End Function
-
     ''' <summary>Hands the text of the next message box to seen and presses its button answering result.</summary>
     Private Shared Function OnNextMessageBox(ByVal seen As Action(Of String), Optional ByVal result As DialogResult = DialogResult.OK) As Timer
         Return OnNext("MessageBoxForm", Sub(box)

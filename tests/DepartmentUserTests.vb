@@ -6,16 +6,6 @@ Imports QuadaLio
 ''' <summary>Departments, users, user import/export and the main window's own jobs, driven through the manager's window.</summary>
 Public Class DepartmentUserTests
 
-    Private Shared Function Unique(ByVal prefix As String) As String
-        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
-
-    ''' <summary>Calls a control's protected On... method, as a click, key or column click on it would.</summary>
-    Private Shared Sub Raise(ByVal target As Control, ByVal onMethod As String, ByVal e As EventArgs)
-        target.GetType().GetMethod(onMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
-        Pump()
-    End Sub
-
     ''' <summary>
     ''' A key pressed in the list: the menus' shortcuts see it first (ProcessCmdKey), then, when none
     ''' takes it, the window's KeyDown (KeyPreview).

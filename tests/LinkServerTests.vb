@@ -36,15 +36,6 @@ Public Class LinkServerTests
         CSConnection.ResetConnectionTimeoutCount()
     End Sub
 
-    Private Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal what As String = "")
-        Dim sw = Stopwatch.StartNew()
-        While Not condition()
-            Assert.True(sw.Elapsed.TotalSeconds < 30, "timed out waiting for " & what)
-            Pump(1)
-            Thread.Sleep(50)
-        End While
-    End Sub
-
     Private Shared Function ServerLog() As String
         Using r As New StreamReader(New FileStream(Path.Combine(ProgramDir, "OMServerService.log"), FileMode.OpenOrCreate, FileAccess.Read, FileShare.ReadWrite))
             Return r.ReadToEnd()

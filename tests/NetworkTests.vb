@@ -5,16 +5,6 @@ Imports QuadaLio
 ''' <summary>The Networks page (IP ranges), driven from the sidebar of the manager's window.</summary>
 Public Class NetworkTests
 
-    Private Shared Function Unique(ByVal prefix As String) As String
-        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
-
-    ''' <summary>Calls a control's protected On... method, as a click or key on it would.</summary>
-    Private Shared Sub Raise(ByVal target As Control, ByVal onMethod As String, ByVal e As EventArgs)
-        target.GetType().GetMethod(onMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
-        Pump()
-    End Sub
-
     Private Shared Sub Key(ByVal page As IPRangeList, ByVal keyData As Keys)
         Raise(page, "OnKeyDown", New KeyEventArgs(keyData))
     End Sub

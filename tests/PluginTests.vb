@@ -56,15 +56,6 @@ Public Class PluginTests
         End Sub
     End Class
 
-    Private Shared Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal what As String)
-        Dim deadline = Now.AddSeconds(30)
-        While Not condition() AndAlso Now < deadline
-            Pump()
-            Threading.Thread.Sleep(50)
-        End While
-        Assert.True(condition(), "waited for " & what)
-    End Sub
-
     ''' <summary>
     ''' Both sample plugins as freshly installed, neither enabled; the sample downloaded in the given
     ''' version and enabled when asked.

@@ -45,15 +45,6 @@ Public Class RegistrationUpdateTests
         End If
     End Sub
 
-    Private Shared Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal what As String)
-        Dim sw = Stopwatch.StartNew()
-        While Not condition()
-            Assert.True(sw.Elapsed.TotalSeconds < 30, "timed out waiting for " & what)
-            Pump(1)
-            Thread.Sleep(50)
-        End While
-    End Sub
-
     Private Shared Function FreePort() As Integer
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()

@@ -14,29 +14,6 @@ Imports Timer = System.Windows.Forms.Timer
 ''' </summary>
 Public Class StatusDeviceNotesTests
 
-    Private Shared Function Unique(ByVal prefix As String) As String
-        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
-    End Function
-
-    ''' <summary>Calls a control's protected On... method, as a click or key on it would.</summary>
-    Private Shared Sub Raise(ByVal target As Control, ByVal onMethod As String, ByVal e As EventArgs)
-        target.GetType().GetMethod(onMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
-        Pump()
-    End Sub
-
-    ''' <summary>Runs act on the next visible form whose type is named typeName (Mono's message and file dialogs).</summary>
-    Private Shared Sub OnNext(ByVal typeName As String, ByVal act As Action(Of Form))
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = typeName)
-                                If dlg Is Nothing Then Exit Sub
-                                tm.Stop()
-                                tm.Dispose()
-                                act(dlg)
-                            End Sub
-        tm.Start()
-    End Sub
-
     ''' <summary>Closes the next message box and gives its text.</summary>
     Private Shared Function NextMessage() As StringBuilder
         Dim text As New StringBuilder
