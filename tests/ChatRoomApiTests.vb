@@ -28,50 +28,6 @@ Public Class ChatRoomApiTests
                              End Sub)
     End Sub
 
-    ''' <summary>
-    ''' Runs act with the manager's server commands (WebAPIClient) going to a listener here, which
-    ''' answers each; returns the command lines (JSON) received once one of the given type came.
-    ''' </summary>
-    Private Shared Function ServerCommands(ByVal act As Action, ByVal type As String) As String
-        Dim lines As New List(Of String)
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim t As New Thread(Sub()
-                                Try
-                                    Do
-                                        Using c = l.AcceptTcpClient(), s = c.GetStream()
-                                            Dim line = New StreamReader(s).ReadLine()
-                                            SyncLock lines
-                                                lines.Add(line)
-                                            End SyncLock
-                                            s.Write(Encoding.UTF8.GetBytes("ok" & vbLf), 0, 3)
-                                        End Using
-                                    Loop
-                                Catch ex As Exception
-                                    ' The listener was stopped.
-                                End Try
-                            End Sub) With {.IsBackground = True}
-        t.Start()
-        ConfigOpt.SetOption("WebAPIPort", CType(l.LocalEndpoint, IPEndPoint).Port)
-        Dim received = Function()
-                           SyncLock lines
-                               Return String.Join(vbLf, lines)
-                           End SyncLock
-                       End Function
-        Try
-            act()
-            Dim deadline = Now.AddSeconds(15)
-            While Not received().Contains("""Type"":""" & type & """") AndAlso Now < deadline
-                Pump(1)
-                Thread.Sleep(20)
-            End While
-        Finally
-            l.Stop()
-            ConfigOpt.SetOption("WebAPIPort", WEB_API_SERVER_PORT)
-        End Try
-        Return received()
-    End Function
-
     Private Shared Function AddUser(ByVal name As String) As User
         Dim u As New User With {.DisplayName = name, .LoginName = name.ToLower(), .Role = "U", .Active = True, .Gender = "M"}
         gLS.AddUser(COMPANY_ID, u)

@@ -42,21 +42,6 @@ Public Class LinkServerTests
         End Using
     End Function
 
-    ''' <summary>Opens the main window as the program does: gMain is set before it loads.</summary>
-    Private Shared Function OpenManager() As QuadaLio.Main
-        Dim f As New QuadaLio.Main()
-        QuadaLio.modCommon.gMain = f
-        f.Show()
-        Pump()
-        Return f
-    End Function
-
-    Private Shared Sub CloseManager(ByVal f As QuadaLio.Main)
-        QuadaLio.modCommon.gMain = Nothing
-        f.Close()
-        f.Dispose()
-    End Sub
-
     <Fact>
     Public Sub ToolbarShowsServerStatusAndSslErrorFollowsStopAndReconnects()
         UseLoopbackPorts()
@@ -97,7 +82,11 @@ Public Class LinkServerTests
         Try
             Dim groupID = CStr(New Random().Next(100000, 999999))
             WebAPIClient.UpdateGroup(groupID)
-            WaitFor(Function() WebAPIClient._missingApiCallList IsNot Nothing AndAlso WebAPIClient._missingApiCallList.Any(Function(a) a.Arg2 = groupID), "kept notice")
+            WaitFor(Function()
+                        SyncLock GetType(WebAPIClient)
+                            Return WebAPIClient._missingApiCallList IsNot Nothing AndAlso WebAPIClient._missingApiCallList.Any(Function(a) a.Arg2 = groupID)
+                        End SyncLock
+                    End Function, "kept notice")
             srv.Start()
             CSConnection.ReConnectToContactServer()
             WaitFor(Function() ServerLog().Contains(String.Format("notice updategroup ({0}|{1}|): ", COMPANY_ID, groupID)), "delivered notice")

@@ -81,18 +81,13 @@ Public Class PluginTests
 
     ''' <summary>Opens the manager as the program does (gMain set first), on Tools, Plugins when asked, runs test and closes it.</summary>
     Private Shared Sub WithManager(ByVal onPlugins As Boolean, ByVal test As Action(Of QuadaLio.Main))
-        Dim f As New QuadaLio.Main()
-        gMain = f
+        Dim f = OpenManager()
         Try
-            f.Show()
-            Pump()
             If onPlugins Then f.PluginsToolStripMenuItem.PerformClick()
             Pump()
             test(f)
         Finally
-            f.Close()
-            f.Dispose()
-            gMain = Nothing
+            CloseManager(f)
         End Try
     End Sub
 

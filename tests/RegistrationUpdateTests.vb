@@ -125,10 +125,7 @@ Public Class RegistrationUpdateTests
 
     ''' <summary>The manager on its General page, gMain set as the program does.</summary>
     Private Shared Function OpenGeneral(Optional ByVal manualUpdate As Boolean = False) As QuadaLio.Main
-        Dim f As New QuadaLio.Main()
-        gMain = f
-        f.Show()
-        Pump()
+        Dim f = OpenManager()
         ' "QuadaLio.exe cu" marks the manual client update panel this way at load.
         If manualUpdate Then f.pnlClientManualUpdate.Tag = "cu"
         f.ServicesToolStripMenuItem.PerformClick()

@@ -101,7 +101,7 @@ Public Class StatusDeviceNotesTests
         Assert.Contains(String.Format("""{0}"",""{1}"",""Lunch"",""{2}""", Day(2, "12:00"), d.NameA, d.Net), lines)
         Assert.Contains(String.Format("""{0}"",""{1}"",""Idle"",""{2}""", Day(2, "11:00"), d.NameB, d.Other), lines)
         ' Without networks there are no tabs and the grid's rows are written.
-        ConfigOpt.SetOption("IPRange", False)
+        ConfigOpt.SetOption("IPRange", False) : ConfigOpt.Store()
         Try
             Raise(s.btnGo, "OnClick", EventArgs.Empty)
             Assert.False(s.tabStatusHistory.Visible)
@@ -112,7 +112,7 @@ Public Class StatusDeviceNotesTests
             Assert.Equal({19, 19}, {lines.Length, lines.Distinct().Count()})
             Assert.Equal(String.Format("""{0}"",""{1}"",""Online""", Day(3, "09:00"), d.NameA), lines(8))
         Finally
-            ConfigOpt.SetOption("IPRange", True)
+            ConfigOpt.SetOption("IPRange", True) : ConfigOpt.Store()
         End Try
         f.Close()
     End Sub
@@ -256,33 +256,6 @@ Public Class StatusDeviceNotesTests
         Raise(n.lblAdd, "OnClick", EventArgs.Empty)
     End Sub
 
-    ''' <summary>Runs act with the manager's server commands going to a listener here; gives the first command line holding type.</summary>
-    Private Shared Function ServerCommand(ByVal act As Action, ByVal type As String) As String
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        ConfigOpt.SetOption("WebAPIPort", CType(l.LocalEndpoint, IPEndPoint).Port)
-        Try
-            act()
-            Dim deadline = Now.AddSeconds(60)
-            While Now < deadline
-                If l.Pending() Then
-                    Using c = l.AcceptTcpClient(), s = c.GetStream()
-                        Dim line = New StreamReader(s).ReadLine()
-                        s.Write(Encoding.UTF8.GetBytes("ok" & vbLf), 0, 3)
-                        If line.Contains(type) Then Return line
-                    End Using
-                Else
-                    Pump(1)
-                    Thread.Sleep(20)
-                End If
-            End While
-            Return ""
-        Finally
-            l.Stop()
-            ConfigOpt.SetOption("WebAPIPort", WEB_API_SERVER_PORT)
-        End Try
-    End Function
-
     <Fact>
     Public Sub NoteSharedWithTwoUsersIsCheckedSavedReopenedAndEdited()
         Dim f = StartManager()
@@ -297,7 +270,7 @@ Public Class StatusDeviceNotesTests
                           act()
                           Return m.ToString()
                       End Function
-        Dim command = ServerCommand(Sub()
+        Dim command = ServerCommands(Sub()
                                         OnNextDialog(Of NotesDetail)(
                                         Sub(n)
                                             messages.Add(message(Sub() n.btnOk.PerformClick()))

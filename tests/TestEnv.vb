@@ -1,3 +1,10 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text
+Imports System.Threading
+Imports QuadaLio
+Imports Timer = System.Windows.Forms.Timer
+
 ''' <summary>
 ''' Where the programs under test live (the tests run in a fresh copy of the output folder), and how a
 ''' test drives the manager's window and its modal dialogs as a user would.
@@ -12,11 +19,101 @@ Public Module TestEnv
 
     ''' <summary>Opens the manager's main window as the program does and lets its load run.</summary>
     Public Function StartManager() As QuadaLio.Main
+        ForgetClosedManagers()
         Dim f As New QuadaLio.Main()
         f.Show()
         Pump()
         Return f
     End Function
+
+    ''' <summary>
+    ''' The program has one main window; the windows of earlier tests stop taking the server's messages,
+    ''' and what they left is finalized now rather than while the next window draws.
+    ''' </summary>
+    Public Sub ForgetClosedManagers()
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        If CSCON Is Nothing Then Exit Sub
+        Dim field = GetType(CSClient).GetField("OnMessageEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim handlers = CType(field.GetValue(CSCON), [Delegate])
+        If handlers Is Nothing Then Exit Sub
+        For Each h In handlers.GetInvocationList().Where(Function(d) TypeOf d.Target Is Form AndAlso CType(d.Target, Form).IsDisposed)
+            handlers = [Delegate].Remove(handlers, h)
+        Next
+        field.SetValue(CSCON, handlers)
+    End Sub
+
+    ''' <summary>
+    ''' Runs act with the manager's server commands (WebAPIClient) going to a listener here, which
+    ''' answers each; returns the command lines (JSON) received once one of the given type came.
+    ''' </summary>
+    Public Function ServerCommands(ByVal act As Action, ByVal type As String) As String
+        Dim lines As New List(Of String)
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim serve = Sub(client As TcpClient)
+                        Try
+                            Using c = client, s = c.GetStream()
+                                Dim line = New StreamReader(s).ReadLine()
+                                SyncLock lines
+                                    If line IsNot Nothing Then lines.Add(line)
+                                End SyncLock
+                                s.Write(Encoding.UTF8.GetBytes("ok" & vbLf), 0, 3)
+                            End Using
+                        Catch ex As Exception
+                            ' A connection that sent nothing or left early.
+                        End Try
+                    End Sub
+        Dim t As New Thread(Sub()
+                                Try
+                                    Do
+                                        Dim c = l.AcceptTcpClient()
+                                        Call New Thread(Sub() serve(c)) With {.IsBackground = True}.Start()
+                                    Loop
+                                Catch ex As Exception
+                                    ' The listener was stopped.
+                                End Try
+                            End Sub) With {.IsBackground = True}
+        t.Start()
+        ' Stored, as the manager reloads its options when it connects again.
+        Dim port = ConfigOpt.GetOption("WebAPIPort", WEB_API_SERVER_PORT)
+        ConfigOpt.SetOption("WebAPIPort", CType(l.LocalEndpoint, IPEndPoint).Port)
+        ConfigOpt.Store()
+        Dim received = Function()
+                           SyncLock lines
+                               Return String.Join(vbLf, lines)
+                           End SyncLock
+                       End Function
+        Try
+            act()
+            Dim sw = Stopwatch.StartNew()
+            While Not received().Contains("""Type"":""" & type & """") AndAlso sw.Elapsed.TotalSeconds < 30
+                Pump(1)
+                Thread.Sleep(20)
+            End While
+        Finally
+            l.Stop()
+            ConfigOpt.SetOption("WebAPIPort", port)
+            ConfigOpt.Store()
+        End Try
+        Return received()
+    End Function
+
+    ''' <summary>Opens the main window as the program does: gMain is set before it loads.</summary>
+    Public Function OpenManager() As QuadaLio.Main
+        ForgetClosedManagers()
+        Dim f As New QuadaLio.Main()
+        QuadaLio.modCommon.gMain = f
+        f.Show()
+        Pump()
+        Return f
+    End Function
+
+    Public Sub CloseManager(ByVal f As QuadaLio.Main)
+        QuadaLio.modCommon.gMain = Nothing
+        f.Close()
+        f.Dispose()
+    End Sub
 
     ''' <summary>Processes the window messages that are waiting.</summary>
     Public Sub Pump(Optional ByVal times As Integer = 5)

@@ -19,5 +19,7 @@ passed=$(grep -o 'result="Pass"' "$run/results.xml" 2>/dev/null | wc -l)
 total=$(grep -oE 'total="[0-9]+"' "$run/results.xml" 2>/dev/null | head -1 | grep -oE '[0-9]+')
 failed=$(( ${total:-0} - passed ))
 [ -f "$run/results.xml" ] || failed=1
+# The failures again at the end, where a shortened log still shows them.
+awk '/result="Fail"/{p=1} p{print} /<\/test>/{p=0}' "$run/results.xml" 2>/dev/null | head -60
 echo "$passed passed, $failed failed"
 [ "$failed" = 0 ] && [ "$passed" -gt 0 ]

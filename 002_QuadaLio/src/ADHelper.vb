@@ -34,7 +34,8 @@ Public Class ADHelper
             Dim groups As List(Of Group) = gLS.GetGroups(COMPANY_ID)
             Dim users As New List(Of User)(gLS.GetUserList(COMPANY_ID))
             Using root As New DirectoryEntry(String.Format("LDAP://{0}/{1}", host, baseDN), userName, password)
-                Using searcher As New DirectorySearcher(root, "(objectClass=person)")
+                Dim searcher As New DirectorySearcher(root, "(objectClass=person)")
+                Try
                     searcher.PageSize = 500
                     For Each name As String In {"sAMAccountName", "uid", "displayName", "cn", "mobile", "telephoneNumber", "distinguishedName", groupAttribute}
                         searcher.PropertiesToLoad.Add(name)
@@ -61,7 +62,9 @@ Public Class ADHelper
                             WebAPIClient.UpdateUser(CStr(u.UserID))
                         Next
                     End Using
-                End Using
+                Finally
+                    Close(searcher)
+                End Try
             End Using
         Catch ex As Exception
             Func.AppendFile("SyncWithAD", ex)
@@ -95,13 +98,27 @@ Public Class ADHelper
     ''' </summary>
     Private Shared Function GetNamingContext(ByVal host As String, ByVal userName As String, ByVal password As String) As String
         Using root As New DirectoryEntry("LDAP://" & host, userName, password)
-            Using searcher As New DirectorySearcher(root, "(objectClass=*)", {"defaultNamingContext", "namingContexts"}, SearchScope.Base)
+            Dim searcher As New DirectorySearcher(root, "(objectClass=*)", {"defaultNamingContext", "namingContexts"}, SearchScope.Base)
+            Try
                 Dim r As SearchResult = searcher.FindOne()
                 If r IsNot Nothing Then Return If(FirstOf(r, "defaultNamingContext", "namingContexts"), String.Empty)
-            End Using
+            Finally
+                Close(searcher)
+            End Try
         End Using
         Return String.Empty
     End Function
+
+    ''' <summary>
+    ''' Mono's LDAP client can throw while closing a connection that its reader thread has already
+    ''' closed; the search is over by then.
+    ''' </summary>
+    Private Shared Sub Close(ByVal searcher As DirectorySearcher)
+        Try
+            searcher.Dispose()
+        Catch ex As NullReferenceException
+        End Try
+    End Sub
 
     ''' <summary>
     ''' "DC=corp,DC=example,DC=com" parts of the entry's name as "corp.example.com".
