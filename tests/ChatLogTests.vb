@@ -31,11 +31,6 @@ Public Class ChatLogTests
         c.btnGo.PerformClick()
     End Sub
 
-    Private Shared Sub Click(ByVal c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        Pump()
-    End Sub
-
     ''' <summary>Selects the list row of the item with this tag (the user list or the chat room list).</summary>
     Private Shared Sub SelectRow(ByVal f As QuadaLio.Main, ByVal tag As Long)
         Dim item = f.lstView.Items.Cast(Of ListViewItem)().First(Function(i) CLng(i.Tag) = tag)
@@ -48,7 +43,7 @@ Public Class ChatLogTests
     Public Sub UserListViewLogShowsTheUsersMessagesOfTheRangeNewestDayFirst()
         Dim d = LogData.Make()
         Using f = TestEnv.StartManager()
-            Click(f.btnUsers)
+            Raise(f.btnUsers, "OnClick", EventArgs.Empty)
             SelectRow(f, d.A)
             f.mnuUserLog.PerformClick()
             Dim c = f.pnlExtension.Controls.OfType(Of CentralLog)().Last()
@@ -105,7 +100,7 @@ Public Class ChatLogTests
     Public Sub ChatRoomViewLogOpensTheRoomsHistoryInAWindow()
         Dim d = LogData.Make()
         Using f = TestEnv.StartManager()
-            Click(f.btnChatRoom)
+            Raise(f.btnChatRoom, "OnClick", EventArgs.Empty)
             SelectRow(f, d.Room.ChatRoomID)
             f.mnuChatRoomViewLog.PerformClick()
             Using c = Application.OpenForms.OfType(Of CentralLog)().Single(Function(x) x.TopLevel)
@@ -161,7 +156,7 @@ Public Class ChatLogTests
         Dim d = LogData.Make()
         Dim opened = Path.Combine(d.SP, "opened.txt")
         Using f = TestEnv.StartManager()
-            Click(f.btnUsers)
+            Raise(f.btnUsers, "OnClick", EventArgs.Empty)
             SelectRow(f, d.B)
             f.mnuUserLog.PerformClick()
             Dim c = f.pnlExtension.Controls.OfType(Of CentralLog)().Last()
@@ -195,7 +190,7 @@ Public Class ChatLogTests
             Dim row = r.lstReport.Items(0).Bounds
             GetType(ListView).GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(r.lstReport, {New MouseEventArgs(MouseButtons.Left, 1, row.X + 5, row.Y + 2, 0)})
             Assert.Equal(4, r.lstReport.Items.Count)
-            OnNextSaveDialog(csv)
+            OnNextFileDialog(csv)
             GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(r.lnkExport, {New LinkLabelLinkClickedEventArgs(r.lnkExport.Links(0))})
             Assert.Equal({"""User"",""With"",""Sent"",""Received"",""Files""",
                           """" & d.NameA & ""","""",5,5,2",
@@ -204,19 +199,6 @@ Public Class ChatLogTests
                           """" & d.NameB & ""","""",1,2,1"}, File.ReadAllLines(csv))
             f.Close()
         End Using
-    End Sub
-
-    ''' <summary>Types the file name into the next Save dialog (Mono's own form) and presses Save.</summary>
-    Private Shared Sub OnNextSaveDialog(ByVal fileName As String)
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim dlg = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "DialogForm" AndAlso x.Visible)
-                                If dlg Is Nothing Then Exit Sub
-                                tm.Stop()
-                                dlg.Controls.OfType(Of ComboBox)().First(Function(x) x.Text.EndsWith(".csv")).Text = fileName
-                                dlg.Controls.OfType(Of Button)().First(Function(x) x.Text = "Save").PerformClick()
-                            End Sub
-        tm.Start()
     End Sub
 
 End Class

@@ -12,22 +12,6 @@ Imports Timer = System.Windows.Forms.Timer
 ''' <summary>Chat rooms (list, add, edit, delete, export), API keys and the API's SSL, driven through the manager's window.</summary>
 Public Class ChatRoomApiTests
 
-    ''' <summary>Hands the text of the next message box to seen and presses its button answering result.</summary>
-    Private Shared Function OnNextMessageBox(ByVal seen As Action(Of String), Optional ByVal result As DialogResult = DialogResult.OK) As Timer
-        Return OnNext("MessageBoxForm", Sub(box)
-                                     seen(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                                     box.Controls.OfType(Of Button)().First(Function(b) b.Text = result.ToString()).PerformClick()
-                                 End Sub)
-    End Function
-
-    ''' <summary>Types fileName into the next open or save file dialog and presses its Open/Save button.</summary>
-    Private Shared Sub OnNextFileDialog(ByVal fileName As String)
-        OnNext("DialogForm", Sub(dlg)
-                                 dlg.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
-                                 dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
-                             End Sub)
-    End Sub
-
     Private Shared Function AddUser(ByVal name As String) As User
         Dim u As New User With {.DisplayName = name, .LoginName = name.ToLower(), .Role = "U", .Active = True, .Gender = "M"}
         gLS.AddUser(COMPANY_ID, u)

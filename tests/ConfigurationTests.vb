@@ -9,49 +9,6 @@ Imports QuadaLio
 ''' </summary>
 Public Class ConfigurationTests
 
-    ''' <summary>Answers every message box that opens while it lives and keeps their texts.</summary>
-    Private Class MessageBoxes
-        Implements IDisposable
-        Public ReadOnly Texts As New List(Of String)
-        Public Answer As DialogResult = DialogResult.OK
-        Private ReadOnly _tm As New Timer With {.Interval = 50}
-
-        Public Sub New()
-            AddHandler _tm.Tick, Sub()
-                                     For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm" AndAlso x.Tag Is Nothing).ToList()
-                                         f.Tag = "answered"
-                                         Texts.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                                         f.DialogResult = Answer
-                                     Next
-                                 End Sub
-            _tm.Start()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _tm.Dispose()
-        End Sub
-    End Class
-
-    ''' <summary>A click on a label, picture or link, as the mouse gives it.</summary>
-    Private Shared Sub Click(ByVal c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        If TypeOf c Is LinkLabel Then
-            GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New LinkLabelLinkClickedEventArgs(DirectCast(c, LinkLabel).Links(0))})
-        End If
-    End Sub
-
-    ''' <summary>Runs action on the next window with this title that opens (file dialogs, input boxes).</summary>
-    Private Shared Sub OnNextWindow(ByVal title As String, ByVal action As Action(Of Form))
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim w = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.Text = title)
-                                If w Is Nothing Then Exit Sub
-                                tm.Dispose()
-                                action(w)
-                            End Sub
-        tm.Start()
-    End Sub
-
     ''' <summary>Types text into the window's first editable box of type T and presses its button with this caption.</summary>
     Private Shared Sub Answer(Of T As Control)(ByVal w As Control, ByVal text As String, ByVal button As String)
         Dim found As New List(Of Control)
@@ -72,13 +29,9 @@ Public Class ConfigurationTests
         Return f
     End Function
 
-    Private Shared Function NewDir() As String
-        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "cfg-" & Guid.NewGuid().ToString("N"))).FullName
-    End Function
-
     ''' <summary>A self-signed certificate with its private key in a new custom.pfx (openssl).</summary>
     Private Shared Function NewPfx(ByVal password As String) As String
-        Dim dir = NewDir()
+        Dim dir = NewDir("cfg-")
         Dim cmd = String.Format("cd {0} && openssl req -x509 -newkey rsa:2048 -nodes -keyout k.pem -out c.pem -subj /CN=Custom-{1} -days 30 && " &
                                 "openssl pkcs12 -export -inkey k.pem -in c.pem -out custom.pfx -passout pass:{2} -keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1",
                                 dir, Guid.NewGuid().ToString("N"), password)
@@ -88,7 +41,7 @@ Public Class ConfigurationTests
 
     <Fact>
     Public Sub SaveKeepsConfigurationAfterRestart()
-        Dim logDir = NewDir(), fileDir = NewDir()
+        Dim logDir = NewDir("cfg-"), fileDir = NewDir("cfg-")
         Using f = Restart(), box As New MessageBoxes()
             f.chkLog.Checked = True : f.txtLogPath.Text = logDir
             f.rdoFileServer.Checked = True : f.txtFileLogPath.Text = fileDir
@@ -115,7 +68,7 @@ Public Class ConfigurationTests
 
     <Fact>
     Public Sub SaveShowsEachCheckOnceAndKeepsTheLastGoodSettings()
-        Dim logDir = NewDir(), full = NewDir()
+        Dim logDir = NewDir("cfg-"), full = NewDir("cfg-")
         Directory.CreateDirectory(Path.Combine(full, "sub"))
         Using f = Restart(), box As New MessageBoxes()
             f.rdoFileP2P.Checked = True : f.chkLimitFileSize.Checked = False : f.rdoDefaultCertificate.Checked = True
@@ -270,7 +223,7 @@ Public Class ConfigurationTests
 
     <Fact>
     Public Sub ArchiveSettingsNeedAFolderAndAreKept()
-        Dim logDir = NewDir(), fileDir = NewDir()
+        Dim logDir = NewDir("cfg-"), fileDir = NewDir("cfg-")
         Dim err As String = Nothing
         Using f = Restart(), box As New MessageBoxes()
             f.chkLog.Checked = True
@@ -414,13 +367,9 @@ Public Class ConfigurationTests
 
     <Fact>
     Public Sub UpdateNotificationIsKeptAndWebLinksOpenTheConfiguredAddress()
-        ' A stand-in for the desktop's URL opener records what it is asked to open.
-        Dim bin = NewDir(), opened = Path.Combine(bin, "opened.txt"), path0 = Environment.GetEnvironmentVariable("PATH")
-        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & opened & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(bin, "xdg-open")).WaitForExit()
         ConfigOpt.Reload() : ConfigOpt.SetOption("WebPort", "15123") : ConfigOpt.SetOption("WebIP", "127.0.0.1") : ConfigOpt.Store()
         Using f = Restart()
-            Environment.SetEnvironmentVariable("PATH", bin & ":" & path0)
+            Dim path0 = Environment.GetEnvironmentVariable("PATH"), log = FakeOpener()
             Click(f.lnkADMIN)
             Environment.SetEnvironmentVariable("PATH", path0)
             Click(f.btnServices)
@@ -431,12 +380,8 @@ Public Class ConfigurationTests
                 Click(g.btnServices)
                 Assert.Equal(kept, g.chkUpdateNotification.Checked)
             End Using
+            Assert.Equal("http://127.0.0.1:15123/admin", Opened(log, 1))
         End Using
-        For i As Integer = 1 To 50
-            If File.Exists(opened) Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
-        Assert.Equal("http://127.0.0.1:15123/admin", File.ReadAllText(opened).Trim())
     End Sub
 
 End Class

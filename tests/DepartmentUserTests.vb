@@ -17,18 +17,6 @@ Public Class DepartmentUserTests
         End If
     End Sub
 
-    ''' <summary>Presses the button of the next message box that answers with result.</summary>
-    Private Shared Sub AnswerNextMessageBox(ByVal result As DialogResult)
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")
-                                If box Is Nothing Then Exit Sub
-                                tm.Stop()
-                                box.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = result.ToString()).PerformClick()
-                            End Sub
-        tm.Start()
-    End Sub
-
     Private Shared Function AddGroup(ByVal name As String) As Long
         Return gLS.AddGroup(New Group With {.CompanyID = COMPANY_ID, .GroupName = name, .FilterType = "", .RemoteDesktop = True, .VoiceChat = True, .VideoChat = True})
     End Function
@@ -147,10 +135,10 @@ Public Class DepartmentUserTests
         f.GroupsToolStripMenuItem.PerformClick()
         Search(f, name)
         SelectOnly(f, name)
-        AnswerNextMessageBox(DialogResult.No)
+        OnNextMessageBox(Nothing, DialogResult.No)
         Press(f, Keys.Delete)
         Assert.NotNull(gLS.GetGroup(CShort(id)))
-        AnswerNextMessageBox(DialogResult.Yes)
+        OnNextMessageBox(Nothing, DialogResult.Yes)
         Press(f, Keys.Delete)
         Assert.Equal(0, f.lstView.Items.Count)
         Assert.Null(gLS.GetGroup(CShort(id)))
@@ -263,15 +251,7 @@ Public Class DepartmentUserTests
             d.Show()
             d.txtDisplayName.Text = "Someone"
             d.txtLoginname.Text = taken.ToUpper()
-            Dim tm As New Timer With {.Interval = 50}
-            AddHandler tm.Tick, Sub()
-                                    Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm")
-                                    If box Is Nothing Then Exit Sub
-                                    tm.Stop()
-                                    message = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-                                    box.Controls.OfType(Of Button).First().PerformClick()
-                                End Sub
-            tm.Start()
+            OnNextMessageBox(Sub(t) message = t)
             d.btnOk.PerformClick()
             Assert.Equal("Login Name already exists!", message)
             Assert.Equal(0L, CLng(d.Tag))
@@ -287,7 +267,7 @@ Public Class DepartmentUserTests
         f.UsersToolStripMenuItem.PerformClick()
         Search(f, prefix)
         SelectOnly(f, prefix & "Admin", prefix & "User")
-        AnswerNextMessageBox(DialogResult.Yes)
+        OnNextMessageBox(Nothing, DialogResult.Yes)
         f.mnuUserDelete.PerformClick()
         Assert.Equal({prefix & "Admin"}, f.lstView.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
         Assert.Null(gLS.GetUser(userID))
@@ -384,22 +364,11 @@ Public Class DepartmentUserTests
 
     <Fact>
     Public Sub HelpContentsOpensTheHelpAddress()
-        ' A stand-in for the desktop's URL opener records what it is asked to open.
-        Dim bin = Path.Combine(Path.GetTempPath(), Unique("opener"))
-        Directory.CreateDirectory(bin)
-        Dim opener = Path.Combine(bin, "xdg-open")
-        File.WriteAllText(opener, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & opener & ".txt""" & vbLf)
-        Process.Start("chmod", "+x " & opener).WaitForExit()
-        Dim path0 = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", bin & ":" & path0)
+        Dim path0 = Environment.GetEnvironmentVariable("PATH"), log = FakeOpener()
         Dim f = StartManager()
         f.ContentsToolStripMenuItem.PerformClick()
         Environment.SetEnvironmentVariable("PATH", path0)
-        For i As Integer = 1 To 50
-            If File.Exists(opener & ".txt") AndAlso New FileInfo(opener & ".txt").Length > 0 Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
-        Assert.Equal("https://help.example/configuring-server-using-server-manager/", File.ReadAllText(opener & ".txt").Trim())
+        Assert.Equal("https://help.example/configuring-server-using-server-manager/", Opened(log, 1))
         f.Close()
     End Sub
 

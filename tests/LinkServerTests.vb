@@ -19,28 +19,11 @@ Public Class LinkServerTests
 
     ''' <summary>ContactServer, ApplicationPort and WebAPIPort on free loopback ports.</summary>
     Private Sub UseLoopbackPorts()
-        Dim ports = Enumerable.Range(0, 3).Select(Function(i)
-                                                      Dim l As New TcpListener(IPAddress.Loopback, 0)
-                                                      l.Start()
-                                                      Dim p = CType(l.LocalEndpoint, IPEndPoint).Port
-                                                      l.Stop()
-                                                      Return p
-                                                  End Function).ToArray()
+        Dim ports = TestEnv.UseLoopbackPorts()
         _contactPort = ports(0)
         _clientPort = ports(1)
         _apiPort = ports(2)
-        ConfigOpt.SetOption("ContactServer", "127.0.0.1:" & ports(0))
-        ConfigOpt.SetOption("ApplicationPort", _clientPort)
-        ConfigOpt.SetOption("WebAPIPort", _apiPort)
-        ConfigOpt.Store()
-        CSConnection.ResetConnectionTimeoutCount()
     End Sub
-
-    Private Shared Function ServerLog() As String
-        Using r As New StreamReader(New FileStream(Path.Combine(ProgramDir, "OMServerService.log"), FileMode.OpenOrCreate, FileAccess.Read, FileShare.ReadWrite))
-            Return r.ReadToEnd()
-        End Using
-    End Function
 
     <Fact>
     Public Sub ToolbarShowsServerStatusAndSslErrorFollowsStopAndReconnects()

@@ -15,24 +15,6 @@ Public Class NetworkTests
         Return f.pnlExtension.Controls.OfType(Of IPRangeList)().Last()
     End Function
 
-    ''' <summary>
-    ''' Presses the button of the next message box named as result (Mono's boxes set the result in their
-    ''' buttons' click handlers); the box's text goes to the returned holder.
-    ''' </summary>
-    Private Shared Function AnswerNextMessageBox(ByVal result As DialogResult) As String()
-        Dim text(0) As String
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")
-                                If box Is Nothing Then Exit Sub
-                                tm.Stop()
-                                text(0) = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-                                box.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = result.ToString()).PerformClick()
-                            End Sub
-        tm.Start()
-        Return text
-    End Function
-
     Private Shared Function AddRange(ByVal name As String, ByVal value As String, Optional ByVal networkID As Long = 9) As Long
         Return gLS.AddIPRange(New IPRange With {.CompanyID = COMPANY_ID, .Name = name, .Value = value, .Type = "R", .UserType = "", .NetworkID = networkID, .UpdatedDate = Now})
     End Function
@@ -131,9 +113,10 @@ Public Class NetworkTests
         Dim added = Enumerable.Range(count, 16 - count).Select(Function(i) AddRange(Unique("Full"), "10.3.0." & i)).ToList()
         Dim f = StartManager()
         Dim page = OpenNetworks(f)
-        Dim message = AnswerNextMessageBox(DialogResult.OK)
+        Dim message As String = Nothing
+        OnNextMessageBox(Sub(t) message = t)
         Raise(page.lblAdd, "OnClick", EventArgs.Empty)
-        Assert.Equal("Networks reached limit!", message(0))
+        Assert.Equal("Networks reached limit!", message)
         Assert.False(Application.OpenForms.OfType(Of IPRangeDetail)().Any())
         added.ForEach(Sub(id) gLS.DeleteIPRange(id))
         f.Close()
@@ -151,7 +134,7 @@ Public Class NetworkTests
                                            loaded = {d.txtName.Text, CStr(d.lblNetwork.Tag), String.Join("|", d.lsvIP.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))}
                                            d.lsvIP.Items(0).Selected = True
                                            Raise(d.lsvIP, "OnDoubleClick", EventArgs.Empty)
-                                           AnswerNextMessageBox(DialogResult.Yes)
+                                           OnNextMessageBox(Nothing, DialogResult.Yes)
                                            Raise(d.lblDelete, "OnClick", EventArgs.Empty)
                                            d.txtIPV4Single.Text = "10.0.0.50"
                                            Raise(d.lblAdd, "OnClick", EventArgs.Empty)
@@ -207,10 +190,10 @@ Public Class NetworkTests
         Dim page = OpenNetworks(f)
         Dim otherName = OtherNetworks().Name
         SelectOnly(page, Row(page, name), Row(page, otherName))
-        AnswerNextMessageBox(DialogResult.No)
+        OnNextMessageBox(Nothing, DialogResult.No)
         Key(page, Keys.Delete)
         Assert.NotNull(gLS.GetIPRange(COMPANY_ID, id))
-        AnswerNextMessageBox(DialogResult.Yes)
+        OnNextMessageBox(Nothing, DialogResult.Yes)
         Key(page, Keys.Delete)
         Assert.Null(Row(page, name))
         Assert.Null(gLS.GetIPRange(COMPANY_ID, id))

@@ -19,42 +19,15 @@ Public Class PluginTests
     Private Shared ReadOnly SampleIni As String = Path.Combine(SampleDir, "sample.ini")
 
     ''' <summary>The stand-in update server over a new releases folder with OM.Sample packages of the given versions.</summary>
-    Private Class UpdateServer
-        Implements IDisposable
-        Private ReadOnly _releases As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "plugins-" & Guid.NewGuid().ToString("N"))).FullName
-        Private ReadOnly _p As Process
+    Private Shared Function PluginServer(ByVal ParamArray versions As String()) As UpdateServer
+        Dim releases = NewDir("plugins-")
+        Array.ForEach(versions, Sub(v) AddPackage(releases, v))
+        Return New UpdateServer(releases)
+    End Function
 
-        Public Sub New(ByVal ParamArray versions As String())
-            Array.ForEach(versions, AddressOf AddPackage)
-            Dim l As New TcpListener(IPAddress.Loopback, 0)
-            l.Start()
-            Dim port = CType(l.LocalEndpoint, IPEndPoint).Port
-            l.Stop()
-            _p = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" {2}", Path.Combine(ProgramDir, "UpdateServer.exe"), _releases, port)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            ConfigOpt.SetOption("UpdateServer", String.Format("http://127.0.0.1:{0}/", port))
-            ConfigOpt.Store()
-            WaitFor(Function() Listens(port), "the update server")
-        End Sub
-
-        Public Sub AddPackage(ByVal version As String)
-            File.WriteAllBytes(Path.Combine(_releases, "OM.Sample_plugin_" & version & ".zip"), New Byte(199999) {})
-        End Sub
-
-        Private Shared Function Listens(ByVal port As Integer) As Boolean
-            Try
-                Using c As New TcpClient("127.0.0.1", port)
-                    Return True
-                End Using
-            Catch ex As SocketException
-                Return False
-            End Try
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _p.Kill()
-            _p.Dispose()
-        End Sub
-    End Class
+    Private Shared Sub AddPackage(ByVal releases As String, ByVal version As String)
+        File.WriteAllBytes(Path.Combine(releases, "OM.Sample_plugin_" & version & ".zip"), New Byte(199999) {})
+    End Sub
 
     ''' <summary>
     ''' Both sample plugins as freshly installed, neither enabled; the sample downloaded in the given
@@ -151,7 +124,7 @@ Public Class PluginTests
     <Fact>
     Public Sub DownloadFetchesTheNewestPackageWithItsProgressAndEnablesThePlugin()
         ResetPlugins()
-        Using srv As New UpdateServer("1.0", "1.1")
+        Using srv = PluginServer("1.0", "1.1")
             WithManager(True, Sub(f)
                                   Dim r = Row(f, Sample)
                                   r.btnDownload.PerformClick()
@@ -167,7 +140,7 @@ Public Class PluginTests
     <Fact>
     Public Sub DownloadWithoutAPackageShowsTheErrorAndOffersDownloadAgain()
         ResetPlugins()
-        Using srv As New UpdateServer()
+        Using srv = PluginServer()
             WithManager(True, Sub(f)
                                   Dim r = Row(f, Sample)
                                   r.btnDownload.PerformClick()
@@ -182,13 +155,13 @@ Public Class PluginTests
     <Fact>
     Public Sub CheckForUpdatesShowsTheNoticeAndTheRedDotAndUpdateNowInstallsIt()
         ResetPlugins("1.1", True)
-        Using srv As New UpdateServer("1.1")
+        Using srv = PluginServer("1.1")
             WithManager(True, Sub(f)
                                   Dim r = Row(f, Sample)
                                   ClickLink(f.lnkPluginUpdate)
                                   Pump()
                                   Assert.False(r.lnkUpdateNow.Visible Or f.picPluginNotification.Visible, "the installed version is the newest")
-                                  srv.AddPackage("1.2")
+                                  AddPackage(srv.Releases, "1.2")
                                   ClickLink(f.lnkPluginUpdate)
                                   WaitFor(Function() r.lblStatus.Text.Contains("1.2"), "the notice")
                                   Assert.True(r.lnkUpdateNow.Visible AndAlso r.picPluginNotification.Visible)
@@ -264,16 +237,11 @@ Public Class PluginTests
     <Fact>
     Public Sub WebPageLinkOpensThePluginsAddress()
         ResetPlugins()
-        Dim bin = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "opener-" & Guid.NewGuid().ToString("N"))).FullName
-        Dim opened = Path.Combine(bin, "opened.txt")
-        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & opened & """" & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(bin, "xdg-open")).WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", bin & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Dim log = FakeOpener()
         WithManager(True, Sub(f)
                               Dim r = Row(f, Sample)
                               ClickLink(r.lnkURL)
-                              WaitFor(Function() File.Exists(opened), "the desktop's opener")
-                              Assert.Equal(r.lnkURL.Text, File.ReadAllText(opened).Trim())
+                              Assert.Equal(r.lnkURL.Text, Opened(log, 1))
                           End Sub)
     End Sub
 

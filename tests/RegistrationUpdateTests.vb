@@ -18,43 +18,12 @@ Public Class RegistrationUpdateTests
     Implements IDisposable
 
     Private Const Server As String = "OutputMessengerServer"
-    ''' <summary>The texts of the message boxes a test met: each is answered, so none is left waiting.</summary>
-    Private ReadOnly _boxes As New List(Of String)
-    Private ReadOnly _tm As New System.Windows.Forms.Timer With {.Interval = 50}
-
-    Public Sub New()
-        AddHandler _tm.Tick, Sub()
-                                 For Each b In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm" AndAlso x.Tag Is Nothing).ToList()
-                                     b.Tag = "answered"
-                                     _boxes.Add(CStr(b.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(b)))
-                                     b.DialogResult = DialogResult.OK
-                                 Next
-                             End Sub
-        _tm.Start()
-    End Sub
+    ''' <summary>The message boxes a test met: each is answered, so none is left waiting.</summary>
+    Private ReadOnly _boxes As New MessageBoxes()
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        _tm.Dispose()
+        _boxes.Dispose()
     End Sub
-
-    ''' <summary>A click on a label or link, as the mouse gives it.</summary>
-    Private Shared Sub Click(ByVal c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        If TypeOf c Is LinkLabel Then
-            GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New LinkLabelLinkClickedEventArgs(DirectCast(c, LinkLabel).Links(0))})
-        End If
-    End Sub
-
-    Private Shared Function FreePort() As Integer
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        FreePort = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-    End Function
-
-    Private Shared Function NewDir() As String
-        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "reg-" & Guid.NewGuid().ToString("N"))).FullName
-    End Function
 
     ''' <summary>A zip in the folder holding the given files (name, content).</summary>
     Private Shared Sub Zip(ByVal zipPath As String, ByVal ParamArray files As Tuple(Of String, Byte())())
@@ -66,56 +35,11 @@ Public Class RegistrationUpdateTests
         End Using
     End Sub
 
-    ''' <summary>
-    ''' Starts the stand-in update server over the releases folder on a free port and points the
-    ''' manager's option "UpdateServer" at it; disposing it ends the server.
-    ''' </summary>
-    Private Class UpdateServer
-        Implements IDisposable
-        Private ReadOnly _p As Process
-
-        Public Sub New(ByVal releases As String)
-            Dim port = FreePort()
-            _p = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" {2}", Path.Combine(ProgramDir, "UpdateServer.exe"), releases, port)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            ConfigOpt.SetOption("UpdateServer", String.Format("http://127.0.0.1:{0}/", port))
-            ConfigOpt.Store()
-            WaitFor(Function()
-                        Try
-                            Using c As New TcpClient("127.0.0.1", port)
-                                Return True
-                            End Using
-                        Catch ex As SocketException
-                            Return False
-                        End Try
-                    End Function, "the update server")
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _p.Kill()
-            _p.Dispose()
-        End Sub
-    End Class
-
-    ''' <summary>The link server's ports (options ContactServer, ApplicationPort, WebAPIPort) on free loopback ports.</summary>
-    Private Shared Sub UseLoopbackPorts()
-        ConfigOpt.SetOption("ContactServer", "127.0.0.1:" & FreePort())
-        ConfigOpt.SetOption("ApplicationPort", FreePort())
-        ConfigOpt.SetOption("WebAPIPort", FreePort())
-        ConfigOpt.Store()
-        CSConnection.ResetConnectionTimeoutCount()
-    End Sub
-
     ''' <summary>The link server (001's main) in this process on free loopback ports; its log is OMServerService.log.</summary>
     Private Shared Function StartLinkServer() As main
         UseLoopbackPorts()
         StartLinkServer = New main()
         StartLinkServer.Start()
-    End Function
-
-    Private Shared Function ServerLog() As String
-        Using r As New StreamReader(New FileStream(Path.Combine(ProgramDir, "OMServerService.log"), FileMode.OpenOrCreate, FileAccess.Read, FileShare.ReadWrite))
-            Return r.ReadToEnd()
-        End Using
     End Function
 
     Private Shared Function Setting(ByVal type As String) As String
@@ -133,13 +57,6 @@ Public Class RegistrationUpdateTests
         Return f
     End Function
 
-    Private Shared Sub CloseManager(ByVal f As QuadaLio.Main)
-        gMain = Nothing
-        If f.IsDisposed Then Return
-        f.Close()
-        f.Dispose()
-    End Sub
-
     ''' <summary>Clicks "Check for updates" and waits until the check has ended.</summary>
     Private Shared Sub CheckForUpdates(ByVal f As QuadaLio.Main)
         Click(f.lnkUpdate)
@@ -153,21 +70,6 @@ Public Class RegistrationUpdateTests
             gLS.SaveSettings(New Settings With {.CompanyID = COMPANY_ID, .Type = t, .Value = ToVersionString(GetType(QuadaLio.Main).Assembly.GetName().Version)})
         Next
     End Sub
-
-    ''' <summary>A stand-in for the desktop's URL opener in PATH; returns the file it writes the address to.</summary>
-    Private Shared Function FakeOpener() As String
-        Dim bin = NewDir()
-        Dim opener = Path.Combine(bin, "xdg-open")
-        File.WriteAllText(opener, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & opener & ".txt""" & vbLf)
-        Process.Start("chmod", "+x " & opener).WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", bin & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Return opener & ".txt"
-    End Function
-
-    Private Shared Function Opened(ByVal log As String, ByVal count As Integer) As String
-        WaitFor(Function() File.Exists(log) AndAlso File.ReadAllLines(log).Length >= count, "the opener")
-        Return File.ReadAllLines(log)(count - 1)
-    End Function
 
     ''' <summary>Stored trial dates: SST the first start, EAT the last check; Nothing removes the value.</summary>
     Private Shared Sub SetTrialDates(ByVal sst As Date?, ByVal eat As Date?)
@@ -193,7 +95,7 @@ Public Class RegistrationUpdateTests
             f.LinkServerToolStripMenuItem.PerformClick()
             f.txtLSRegID.Text = "OMS-1234-5678"
             Click(f.btnSave)
-            Assert.Contains("Company Name is required!", _boxes)
+            Assert.Contains("Company Name is required!", _boxes.Texts)
             Assert.True(ServiceControlManager.IsInstalled(Server))
 
             f.txtCompanyName.Text = "Refused " & Guid.NewGuid().ToString("N")
@@ -228,7 +130,7 @@ Public Class RegistrationUpdateTests
             f.LinkServerToolStripMenuItem.PerformClick()
             f.txtCompanyName.Text = name
             Click(f.btnSave)
-            Assert.Contains(RestartLinkServerMsg, _boxes)
+            Assert.Contains(RestartLinkServerMsg, _boxes.Texts)
             CloseManager(f)
             Assert.Equal(0, COMPANY_ID)
             Assert.Equal(name, gLS.GetDefaultCompany(COMPANY_ID).CompanyName)
@@ -286,7 +188,7 @@ Public Class RegistrationUpdateTests
 
     <Fact>
     Public Sub CheckForUpdatesShowsNewerVersionsKeepsThemAndLinksTheirNotes()
-        Dim rel = NewDir()
+        Dim rel = NewDir("reg-")
         Zip(Path.Combine(rel, "OMTest_server_9.0.0.zip"), Tuple.Create("OMTest_server_9.0.0.exe", New Byte() {0}))
         Zip(Path.Combine(rel, "OMTest_wpatch_9.0.1.zip"), Tuple.Create("client.txt", New Byte() {0}))
         File.WriteAllText(Path.Combine(rel, "OMTest_server_9.0.0.html"), "notes")
@@ -320,7 +222,7 @@ Public Class RegistrationUpdateTests
 
     <Fact>
     Public Sub NoNewerVersionShowsNothingNewAndLicenceQuestionsAreRefused()
-        Dim rel = NewDir()
+        Dim rel = NewDir("reg-")
         Zip(Path.Combine(rel, "OMTest_server_0.9.0.zip"), Tuple.Create("OMTest_server_0.9.0.exe", New Byte() {0}))
         Dim f = OpenGeneral()
         Try
@@ -340,7 +242,7 @@ Public Class RegistrationUpdateTests
 
     ''' <summary>A program that writes "started" to the marker file, as the server's installer in a release.</summary>
     Private Shared Function Installer(ByVal name As String, ByVal marker As String) As Byte()
-        Dim dir = NewDir()
+        Dim dir = NewDir("reg-")
         Dim ab = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName(Path.GetFileNameWithoutExtension(name)), AssemblyBuilderAccess.Save, dir)
         Dim t = ab.DefineDynamicModule("Setup", name).DefineType("Setup", TypeAttributes.Public)
         Dim m = t.DefineMethod("Main", MethodAttributes.Public Or MethodAttributes.Static, GetType(Void), Type.EmptyTypes)
@@ -357,7 +259,7 @@ Public Class RegistrationUpdateTests
 
     <Fact>
     Public Sub DownloadAndInstallServerUnpacksAndStartsTheInstallerAndCloses()
-        Dim rel = NewDir(), marker = Path.Combine(NewDir(), "started.txt")
+        Dim rel = NewDir("reg-"), marker = Path.Combine(NewDir("reg-"), "started.txt")
         Zip(Path.Combine(rel, "OMTest_server_9.1.0.zip"), Tuple.Create("OMTest_server_9.1.0.exe", Installer("OMTest_server_9.1.0.exe", marker)))
         Dim temp = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Output Messenger Server", "Temp")
         Dim f = OpenGeneral()
@@ -379,7 +281,7 @@ Public Class RegistrationUpdateTests
 
     <Fact>
     Public Sub DownloadAndPushClientStoresTheVersionAndNotifiesTheServer()
-        Dim rel = NewDir()
+        Dim rel = NewDir("reg-")
         For Each n In {"OMTest_wpatch_9.2.0.zip", "OMTest_wpatch_9.2.0_x64.zip"}
             Zip(Path.Combine(rel, n), Tuple.Create("client.txt", New Byte() {0}))
         Next
@@ -407,7 +309,7 @@ Public Class RegistrationUpdateTests
 
     <Fact>
     Public Sub PushClientToAllSendsTheDownloadedPatchAgain()
-        Dim rel = NewDir()
+        Dim rel = NewDir("reg-")
         Zip(Path.Combine(rel, "OMTest_wpatch_9.4.0.zip"), Tuple.Create("client.txt", New Byte() {0}))
         Dim updates = Directory.CreateDirectory(Path.Combine(ProgramDir, "ClientUpdates")).FullName
         File.WriteAllText(Path.Combine(updates, "OMTest_wpatch_9.4.0.zip"), "downloaded before")
@@ -433,27 +335,13 @@ Public Class RegistrationUpdateTests
     Public Sub ManualClientUpdateCopiesThePatchRemovesOlderOnesAndNotifiesTheServer()
         Dim updates = Directory.CreateDirectory(Path.Combine(ProgramDir, "ClientUpdates")).FullName
         File.WriteAllText(Path.Combine(updates, "OMTest_wpatch_9.3.0.zip"), "older")
-        Dim patch = Path.Combine(NewDir(), "OMTest_wpatch_9.3.1.zip")
+        Dim patch = Path.Combine(NewDir("reg-"), "OMTest_wpatch_9.3.1.zip")
         Zip(patch, Tuple.Create("client.txt", New Byte() {0}))
         Dim srv = StartLinkServer()
         Dim f = OpenGeneral(manualUpdate:=True)
         Try
             Assert.True(f.pnlClientManualUpdate.Visible)
-            Dim t As New System.Windows.Forms.Timer With {.Interval = 50}
-            AddHandler t.Tick, Sub()
-                                   Dim dlg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.Text = "Open")
-                                   If dlg Is Nothing Then Exit Sub
-                                   t.Dispose()
-                                   Dim all As New List(Of Control)
-                                   Dim walk As Action(Of Control) = Sub(c)
-                                                                        all.Add(c)
-                                                                        For Each child As Control In c.Controls : walk(child) : Next
-                                                                    End Sub
-                                   walk(dlg)
-                                   all.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = patch
-                                   all.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
-                               End Sub
-            t.Start()
+            OnNextFileDialog(patch)
             Click(f.btnUpdateClientBrowse)
             Assert.Equal(patch, f.txtUpdateClientPath.Text)
             Click(f.btnUpdateClient)

@@ -30,20 +30,6 @@ Public Class ServiceControlTests
         Return f.lstView.Items(Server)
     End Function
 
-    ''' <summary>Hands the text of the next message box to seen and closes the box.</summary>
-    Private Shared Sub OnNextMessageBox(ByVal seen As Action(Of String))
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm")
-                                If box Is Nothing Then Exit Sub
-                                tm.Stop()
-                                tm.Dispose()
-                                seen(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                                box.Close()
-                            End Sub
-        tm.Start()
-    End Sub
-
     <Fact>
     Public Sub GeneralPageListsServicesPushRowsAndUpdateNotification()
         Using f = OpenGeneral()

@@ -17,20 +17,9 @@ Public Class StatusDeviceNotesTests
     ''' <summary>Closes the next message box and gives its text.</summary>
     Private Shared Function NextMessage() As StringBuilder
         Dim text As New StringBuilder
-        OnNext("MessageBoxForm", Sub(box)
-                                     text.Append(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-                                     box.Controls.OfType(Of Button)().First().PerformClick()
-                                 End Sub)
+        OnNextMessageBox(Sub(t) text.Append(t))
         Return text
     End Function
-
-    ''' <summary>Types the file name into the next Save dialog and presses Save.</summary>
-    Private Shared Sub OnNextSaveDialog(ByVal fileName As String)
-        OnNext("DialogForm", Sub(dlg)
-                                 dlg.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
-                                 dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
-                             End Sub)
-    End Sub
 
     Private Shared Function Day(ByVal daysAgo As Integer, Optional ByVal time As String = "00:00") As Date
         Return Date.Today.AddDays(-daysAgo).Add(TimeSpan.Parse(time))
@@ -93,7 +82,7 @@ Public Class StatusDeviceNotesTests
         Dim s = OpenStatusHistory(f, d)
         CustomRange(s.cboDate, s.dtpCustomDate1, s.dtpCustomDate2, s.btnGo, 3, 1)
         Dim csv = Path.Combine(Path.GetTempPath(), Unique("status") & ".csv")
-        OnNextSaveDialog(csv)
+        OnNextFileDialog(csv)
         Raise(s.lblExport, "OnClick", EventArgs.Empty)
         Dim lines = File.ReadAllLines(csv).Where(Function(l) l <> "").ToArray()
         Assert.Equal("""Date"",""User"",""Status"",""Network""", lines(0))
@@ -106,7 +95,7 @@ Public Class StatusDeviceNotesTests
             Raise(s.btnGo, "OnClick", EventArgs.Empty)
             Assert.False(s.tabStatusHistory.Visible)
             csv = Path.Combine(Path.GetTempPath(), Unique("status") & ".csv")
-            OnNextSaveDialog(csv)
+            OnNextFileDialog(csv)
             Raise(s.lblExport, "OnClick", EventArgs.Empty)
             lines = File.ReadAllLines(csv).Where(Function(l) l <> "").ToArray()
             Assert.Equal({19, 19}, {lines.Length, lines.Distinct().Count()})
@@ -190,7 +179,7 @@ Public Class StatusDeviceNotesTests
         Raise(r.dgvDailyReport, "OnScroll", New ScrollEventArgs(ScrollEventType.EndScroll, shown - 1))
         Assert.True(r.dgvDailyReport.Rows.Count > shown)
         Dim csv = Path.Combine(Path.GetTempPath(), Unique("worktime") & ".csv")
-        OnNextSaveDialog(csv)
+        OnNextFileDialog(csv)
         Raise(r.lblExport, "OnClick", EventArgs.Empty)
         Dim lines = File.ReadAllLines(csv).Where(Function(l) l <> "").ToArray()
         Assert.Equal({CsvLine("Date", "User", "Login Time", "Logout Time", "Working Duration", "Break Duration"), CsvLine("", "", "", "", "101:00", "0:45"),

@@ -111,6 +111,7 @@ Public Module TestEnv
 
     Public Sub CloseManager(ByVal f As QuadaLio.Main)
         QuadaLio.modCommon.gMain = Nothing
+        If f.IsDisposed Then Return
         f.Close()
         f.Dispose()
     End Sub
@@ -151,6 +152,87 @@ Public Module TestEnv
         End While
     End Sub
 
+    ''' <summary>A loopback port nothing listens on.</summary>
+    Public Function FreePort() As Integer
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        FreePort = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+    End Function
+
+    ''' <summary>The link server's ports (options ContactServer, ApplicationPort, WebAPIPort) on free loopback ports, in that order.</summary>
+    Public Function UseLoopbackPorts() As Integer()
+        Dim ports = {FreePort(), FreePort(), FreePort()}
+        ConfigOpt.SetOption("ContactServer", "127.0.0.1:" & ports(0))
+        ConfigOpt.SetOption("ApplicationPort", ports(1))
+        ConfigOpt.SetOption("WebAPIPort", ports(2))
+        ConfigOpt.Store()
+        CSConnection.ResetConnectionTimeoutCount()
+        Return ports
+    End Function
+
+    ''' <summary>The log of the link server (001's main) run in this process.</summary>
+    Public Function ServerLog() As String
+        Using r As New StreamReader(New FileStream(Path.Combine(ProgramDir, "OMServerService.log"), FileMode.OpenOrCreate, FileAccess.Read, FileShare.ReadWrite))
+            Return r.ReadToEnd()
+        End Using
+    End Function
+
+    ''' <summary>A new empty folder under the temporary folder.</summary>
+    Public Function NewDir(ByVal prefix As String) As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), prefix & Guid.NewGuid().ToString("N"))).FullName
+    End Function
+
+    ''' <summary>A stand-in for the desktop's URL opener in PATH; returns the file it writes the address to.</summary>
+    Public Function FakeOpener() As String
+        Dim bin = NewDir("opener-")
+        Dim opener = Path.Combine(bin, "xdg-open")
+        File.WriteAllText(opener, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & opener & ".txt""" & vbLf)
+        Process.Start("chmod", "+x " & opener).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return opener & ".txt"
+    End Function
+
+    ''' <summary>The count-th address the stand-in opener was asked to open, once it came.</summary>
+    Public Function Opened(ByVal log As String, ByVal count As Integer) As String
+        WaitFor(Function() File.Exists(log) AndAlso File.ReadAllLines(log).Length >= count, "the opener")
+        Return File.ReadAllLines(log)(count - 1)
+    End Function
+
+    ''' <summary>A click on a label, picture or link, as the mouse gives it.</summary>
+    Public Sub Click(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        If TypeOf c Is LinkLabel Then
+            GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New LinkLabelLinkClickedEventArgs(DirectCast(c, LinkLabel).Links(0))})
+        End If
+    End Sub
+
+    ''' <summary>The text of a Mono message box.</summary>
+    Public Function MessageText(ByVal box As Form) As String
+        Return CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+    End Function
+
+    ''' <summary>Hands the text of the next message box to seen (when given) and presses its button answering result.</summary>
+    Public Function OnNextMessageBox(ByVal seen As Action(Of String), Optional ByVal result As DialogResult = DialogResult.OK) As Timer
+        Return OnNext("MessageBoxForm", Sub(box)
+                                            If seen IsNot Nothing Then seen(MessageText(box))
+                                            box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = result.ToString()).PerformClick()
+                                        End Sub)
+    End Function
+
+    ''' <summary>Types fileName into the next open or save file dialog and presses its Open/Save button.</summary>
+    Public Sub OnNextFileDialog(ByVal fileName As String)
+        OnNext("DialogForm", Sub(dlg)
+                                 dlg.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+                                 dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                             End Sub)
+    End Sub
+
+    ''' <summary>Runs action on the next window with this title that opens (input boxes).</summary>
+    Public Sub OnNextWindow(ByVal title As String, ByVal action As Action(Of Form))
+        OnNextForm(Function(x) x.Text = title, action)
+    End Sub
+
     ''' <summary>Runs act on the next visible form whose type is named typeName (Mono's message and file dialogs).</summary>
     Public Function OnNext(ByVal typeName As String, ByVal act As Action(Of Form)) As Timer
         Return OnNextForm(Function(x) x.GetType().Name = typeName, act)
@@ -170,3 +252,58 @@ Public Module TestEnv
     End Function
 
 End Module
+
+''' <summary>Answers every message box that opens while it lives and keeps their texts.</summary>
+Public Class MessageBoxes
+    Implements IDisposable
+    Public ReadOnly Texts As New List(Of String)
+    Public Answer As DialogResult = DialogResult.OK
+    Private ReadOnly _tm As New Timer With {.Interval = 50}
+
+    Public Sub New()
+        AddHandler _tm.Tick, Sub()
+                                 For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType().Name = "MessageBoxForm" AndAlso x.Tag Is Nothing).ToList()
+                                     f.Tag = "answered"
+                                     Texts.Add(MessageText(f))
+                                     f.DialogResult = Answer
+                                 Next
+                             End Sub
+        _tm.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _tm.Dispose()
+    End Sub
+End Class
+
+''' <summary>
+''' The stand-in update server (stubs/UpdateServer) over a releases folder, on a free loopback port,
+''' with the manager's option "UpdateServer" pointed at it; disposing it ends the server.
+''' </summary>
+Public Class UpdateServer
+    Implements IDisposable
+    Public ReadOnly Releases As String
+    Private ReadOnly _p As Process
+
+    Public Sub New(ByVal releases As String)
+        Me.Releases = releases
+        Dim port = FreePort()
+        _p = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" {2}", Path.Combine(ProgramDir, "UpdateServer.exe"), releases, port)) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        ConfigOpt.SetOption("UpdateServer", String.Format("http://127.0.0.1:{0}/", port))
+        ConfigOpt.Store()
+        WaitFor(Function()
+                    Try
+                        Using c As New TcpClient("127.0.0.1", port)
+                            Return True
+                        End Using
+                    Catch ex As SocketException
+                        Return False
+                    End Try
+                End Function, "the update server")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _p.Kill()
+        _p.Dispose()
+    End Sub
+End Class
