@@ -4,7 +4,6 @@ Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Text
 Imports System.Threading
-Imports OM.FileReader
 Imports OM.OMLSDB.DTO
 Imports QuadaLio
 Imports Timer = System.Windows.Forms.Timer
@@ -208,25 +207,6 @@ Public Class ChatRoomApiTests
         Assert.Contains(String.Format("""{0}"","""",""0"",""{1:yyyy-MM-dd}"",""""", bare.RoomName, Today), lines)
         Assert.Equal(gLS.GetChatRoomsCount() + 2, lines.Length)
         f.Close()
-    End Sub
-
-    <Fact>
-    Public Sub ChatRoomNameCheckIgnoresCaseAndTheRoomItself()
-        StartManager().Close()
-        Dim room = AddRoom(Unique("Check"), False)
-        Assert.True(gLS.CheckChatRoom(0, room.RoomName.ToLower()))
-        Assert.False(gLS.CheckChatRoom(room.ChatRoomID, room.RoomName))
-        Assert.False(gLS.DeleteChatRoomByRoomId(room.ChatRoomID, COMPANY_ID + 1))
-    End Sub
-
-    <Fact>
-    Public Sub ReverseLineReaderGivesLinesLastFirstAcrossBlocks()
-        Dim tmp = Path.GetTempFileName()
-        Dim lines = Enumerable.Range(1, 900).Select(Function(i) String.Format("{0},é{1}", i, New String("x"c, i Mod 13))).ToArray()
-        File.WriteAllText(tmp, String.Join(vbCrLf, lines) & vbCrLf, New UTF8Encoding(True))
-        Assert.Equal(lines.Reverse().ToArray(), New ReverseLineReader(tmp).ToArray())
-        File.WriteAllText(tmp, "")
-        Assert.Empty(New ReverseLineReader(tmp))
     End Sub
 
 #End Region

@@ -286,7 +286,9 @@ Public Class ConfigurationTests
     <Fact>
     Public Sub ClientSettingsKeepFeaturesVoiceCodecAndHiddenOfflineUsers()
         Dim dept = "Hidden-" & Guid.NewGuid().ToString("N"), deptID As Long, shown As Object() = Nothing
-        Dim hidden = Function(h As frmHideOfflineUsers) h.HideOfflineUsersList.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(2).Value) = dept).Cells(0)
+        Dim hidden = Function(h As frmHideOfflineUsers, name As String) h.HideOfflineUsersList.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(2).Value) = name).Cells(0)
+        Dim ticks = Function(h As frmHideOfflineUsers) String.Join(",", h.HideOfflineUsersList.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).Distinct().ToArray())
+        Dim allTicked As String = Nothing, allUnticked As String = Nothing
         Using f = Restart()
             deptID = gLS.AddGroup(New OM.OMLSDB.DTO.Group With {.CompanyID = COMPANY_ID, .GroupName = dept})
             OnNextDialog(Of frmClientSettings)(Sub(d)
@@ -297,7 +299,8 @@ Public Class ConfigurationTests
                                                                                      End Sub)
                                                    Click(d.lnkVoiceSettings)
                                                    OnNextDialog(Of frmHideOfflineUsers)(Sub(h)
-                                                                                            hidden(h).Value = True
+                                                                                            hidden(h, "All").Value = True
+                                                                                            allTicked = ticks(h)
                                                                                             h.OK_Button.PerformClick()
                                                                                         End Sub)
                                                    Click(d.lnkHideOffline)
@@ -308,6 +311,7 @@ Public Class ConfigurationTests
         Assert.False(gLS.GetClientSettings(COMPANY_ID).VideoChat)
         Assert.StartsWith("Speex^", gLS.GetSettingsByBigType(COMPANY_ID, "VoiceCodecSettings").Value)
         Assert.Contains("G" & deptID, gLS.GetSettingsByBigType(COMPANY_ID, "HideOfflineUsers").Value.Split(","c))
+        Assert.Contains("All", gLS.GetSettingsByBigType(COMPANY_ID, "HideOfflineUsers").Value.Split(","c))
         Using f = Restart()
             OnNextDialog(Of frmClientSettings)(Sub(d)
                                                    shown = {d.chkVideoChat.Checked, Nothing, Nothing}
@@ -317,7 +321,9 @@ Public Class ConfigurationTests
                                                                                      End Sub)
                                                    Click(d.lnkVoiceSettings)
                                                    OnNextDialog(Of frmHideOfflineUsers)(Sub(h)
-                                                                                            shown(2) = hidden(h).Value
+                                                                                            shown(2) = hidden(h, dept).Value
+                                                                                            hidden(h, "All").Value = False
+                                                                                            allUnticked = ticks(h)
                                                                                             h.Cancel_Button.PerformClick()
                                                                                         End Sub)
                                                    Click(d.lnkHideOffline)
@@ -326,6 +332,7 @@ Public Class ConfigurationTests
             Click(f.btnClientSettings)
         End Using
         Assert.Equal({False, True, True}, shown)
+        Assert.Equal({"True", "False"}, {allTicked, allUnticked})
         gLS.SaveClientSettings(COMPANY_ID, New OM.OMLSDB.DTO.ClientSettings With {.RemoteDesktop = True, .VoiceChat = True, .VideoChat = True})
     End Sub
 

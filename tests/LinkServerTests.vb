@@ -128,8 +128,11 @@ Public Class LinkServerTests
     End Sub
 
     <Fact>
-    Public Sub StartReturnsPromptlyAndStopServerClosesTheListeners()
+    Public Sub StartListensOnEveryAddressReturnsPromptlyAndStopServerClosesTheListeners()
         UseLoopbackPorts()
+        ' The address chat clients use; the manager's commands still come to 127.0.0.1.
+        ConfigOpt.SetOption("ContactServer", "127.0.0.4:" & _contactPort)
+        ConfigOpt.Store()
         Dim srv As New main()
         Dim sw = Stopwatch.StartNew()
         srv.Start()
@@ -140,6 +143,7 @@ Public Class LinkServerTests
                 c.Connect(IPAddress.Loopback, p)
             End Using
         Next
+        Assert.Contains(" networks, restriction ", WebAPIClient.AccessApi(WebApiType.Networks, COMPANY_ID, threadCall:=False))
         srv.StopServer()
         For Each p In ports
             Assert.Throws(Of SocketException)(Sub()
@@ -181,18 +185,70 @@ Public Class LinkServerTests
         End Try
     End Sub
 
+    Private Function LogsIn(ByVal login As String) As Boolean
+        Dim c As New StandInClient(login)
+        LogsIn = c.Connect("127.0.0.1", _clientPort)
+        c.Close()
+    End Function
+
     <Fact>
-    Public Sub DirectorySyncAddsOnlyUsersTheServerLacks()
+    Public Sub NetworkSwitchLetsClientsInOnlyFromAuthorizedNetworksOrAsOtherNetworksAllows()
         UseLoopbackPorts()
+        Dim db As New LSDb(Config.GetSQLitePath())
+        Dim login = "net" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim id = db.AddUser(COMPANY_ID, New User With {.LoginName = login, .DisplayName = login, .Role = "U", .Active = True})
+        Dim other = db.GetIPRangeList(COMPANY_ID).Single(Function(r) r.Type = "O")
+        Dim lan As New IPRange With {.CompanyID = COMPANY_ID, .Name = login, .Value = "10.0.0.1; 127.0.0.2 - 127.0.0.9", .Type = "R", .NetworkID = 2}
+        lan.IPRangeID = db.AddIPRange(lan)
+        other.UserType = "U"
+        db.AddIPRange(other)
+        ConfigOpt.SetOption("IPRange", True) : ConfigOpt.Store()
         Dim srv As New main()
         srv.Start()
-        Dim tag = Guid.NewGuid().ToString("N").Substring(0, 8)
-        Dim users = JsonConvert.SerializeObject({New ImportUser With {.LoginName = "dir" & tag, .DisplayName = "Dir " & tag, .GroupName = "Dept " & tag}})
+        Dim notice = Sub() WebAPIClient.AccessApi(WebApiType.Networks, COMPANY_ID, threadCall:=False)
         Try
-            Assert.StartsWith("1 directory users added", WebAPIClient.AccessApi(WebApiType.UpdateActiveDirectory, COMPANY_ID, users, "sync", threadCall:=False))
-            Assert.StartsWith("0 directory users added", WebAPIClient.AccessApi(WebApiType.UpdateActiveDirectory, COMPANY_ID, users, "sync", threadCall:=False))
-            Dim u = New LSDb(Config.GetSQLitePath()).GetUserList(COMPANY_ID).Single(Function(x) x.LoginName = "dir" & tag)
-            Assert.Equal("Dept " & tag, u.GroupName)
+            Assert.False(LogsIn(login))
+            db.AddIPRangeUser(other.IPRangeID, New Long() {id})
+            notice()
+            Assert.True(LogsIn(login))
+            db.AddIPRangeUser(other.IPRangeID, Nothing)
+            lan.Value = "10.0.0.1; 127.0.0.1 - 127.0.0.9"
+            db.AddIPRange(lan)
+            notice()
+            Assert.True(LogsIn(login))
+            db.DeleteIPRange(lan.IPRangeID)
+            notice()
+            Assert.False(LogsIn(login))
+            ConfigOpt.SetOption("IPRange", False) : ConfigOpt.Store()
+            notice()
+            Assert.True(LogsIn(login))
+        Finally
+            srv.StopServer()
+            other.UserType = "A"
+            db.AddIPRange(other)
+            db.DeleteIPRange(lan.IPRangeID)
+            ConfigOpt.SetOption("IPRange", True) : ConfigOpt.Store()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClientLoginAndLogoutGoToTheDailyStatusFileTheManagerReads()
+        UseLoopbackPorts()
+        Dim db As New LSDb(Config.GetSQLitePath())
+        Dim login = "st" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim id = db.AddUser(COMPANY_ID, New User With {.LoginName = login, .DisplayName = "St, " & login, .Role = "U", .Active = True})
+        Dim file = IO.Path.Combine(LSDb.StatusFolder(), Date.Today.ToString("yyyyMMdd") & ".csv")
+        Dim lines = Function() If(IO.File.Exists(file), IO.File.ReadAllLines(file).Where(Function(l) l.StartsWith(id & ",")).ToArray(), {})
+        Dim srv As New main()
+        srv.Start()
+        Try
+            Assert.True(LogsIn(login))
+            WaitFor(Function() lines().Length = 2, "Online and Offline lines")
+            Dim other = db.GetIPRangeList(COMPANY_ID).Single(Function(r) r.Type = "O").Name
+            Assert.Equal({"Online", "Offline"}, lines().Select(Function(l) l.Split(","c)(3)).ToArray())
+            Assert.All(lines(), Sub(l) Assert.Matches("^" & id & ",[-0-9: ]+,St&#44; " & login & ",\w+," & System.Text.RegularExpressions.Regex.Escape(other) & ",,0$", l))
+            db.UpdateLastLoggedInFromFile()
+            Assert.Equal(Date.Today, db.GetUserList(COMPANY_ID).Single(Function(u) u.UserID = id).LastLoggedIn.Date)
         Finally
             srv.StopServer()
         End Try

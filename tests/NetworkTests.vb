@@ -202,4 +202,15 @@ Public Class NetworkTests
         f.Close()
     End Sub
 
+    <Fact>
+    Public Sub RestartingTheManagerAddsNoOtherNetworksEntry()
+        StartManager().Close()
+        StartManager().Close()
+        Using cn As New Mono.Data.Sqlite.SqliteConnection(gLS.ConnectionString), cmd = cn.CreateCommand()
+            cn.Open()
+            cmd.CommandText = "SELECT COUNT(*) FROM IPRanges WHERE Type = 'O'"
+            Assert.Equal(1L, CLng(cmd.ExecuteScalar()))
+        End Using
+    End Sub
+
 End Class

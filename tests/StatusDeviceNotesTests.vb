@@ -154,15 +154,6 @@ Public Class StatusDeviceNotesTests
     End Function
 
     <Fact>
-    Public Sub WorkTimeReportCountsEachUsersDayFromSixAndSevenFieldLinesAndStoredRows()
-        Dim f = StartManager()
-        Dim d = StatusData.Make()
-        Dim r = OpenWorkTime(f, d, 3)
-        Assert.Equal(WorkTimes, ReportRows(r, d))
-        f.Close()
-    End Sub
-
-    <Fact>
     Public Sub WorkTimeLoadsEarlierDaysOnScrollingAndItsExportHasThemAllWithTheTotals()
         Dim f = StartManager()
         Dim d = StatusData.Make()

@@ -1,9 +1,11 @@
 #!/usr/bin/env bash
-# Builds everything, then runs the tests under Mono and Xvfb in a fresh copy of the output folder.
+# Starts the test hosts, builds everything, then runs the tests under Mono and Xvfb in a fresh copy of the output folder.
 # Prints "N passed, N failed" and exits non-zero when a test fails.
 set -uo pipefail
 cd "$(dirname "$0")/.."
 dotnet build tests/Tests.vbproj -nologo -v q 2>&1 | grep -E " error |Elapsed" ; [ "${PIPESTATUS[0]}" = 0 ] || { echo "0 passed, 1 failed"; exit 1; }
+# The directory, mail and MySQL hosts of the Configuration tests, on loopback.
+bash tests/hosts/start.sh
 run=$(mktemp -d /tmp/quadalio-tests.XXXXXX)
 cp -r bin/. "$run/"
 # The runner hosts the manager's forms, so it takes the manager's runtime setting (see 002_QuadaLio/src/App.config).

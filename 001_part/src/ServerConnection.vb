@@ -11,6 +11,9 @@ Public Class ServerConnection
     ''' <summary>The chat client's user; Nothing for a manager.</summary>
     Public Property User As User
 
+    ''' <summary>The network (IPRanges row) the connection's address falls in; Nothing when none.</summary>
+    Public Property Network As IPRange
+
     ''' <summary>Starts receiving from the accepted socket; called once the handlers are attached.</summary>
     Public Sub Start(ByVal s As Socket)
         StartReceiving(s)

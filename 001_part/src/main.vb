@@ -15,8 +15,7 @@ Imports OM.Packet.protocol.iq
 ''' <summary>
 ''' The link server that the service runs: started by LinkServerService.OnStart, stopped by OnStop
 ''' and reset on shutdown. It reads the manager's options (QuadaLio.ConfigOpt) and database (LSDb)
-''' in its folder, holds the users, departments, chat rooms, networks and settings it serves, and
-''' listens (on the ContactServer option's IP address when it names one, else on every address):
+''' in its folder, holds the users and networks it serves, and listens on every address:
 ''' - contact server (option "ContactServer" host:port, port 14130): a server manager logs in with
 '''   Chr(30) &amp; "^MGR", gets Chr(31) &amp; host &amp; "^MGR", then an XML element stream: the server
 '''   status (message cmd 254, smtype "serverstatus") and the chat clients' vCards;
@@ -24,7 +23,12 @@ Imports OM.Packet.protocol.iq
 '''   &amp; "^USR", gets Chr(31) &amp; display name &amp; "^" &amp; role, and answers the vCard question;
 ''' - Web API (option "WebAPIPort", 14125): one JSON line (AccessApiArgs) in and one reply line out,
 '''   from this machine only; or HTTP: POST /api/authenticate, POST /api/command (Bearer token).
-''' Every command (notice) is acted on and logged.
+''' It lets chat clients in (as active users, from the networks the Networks page allows when its
+''' switch, option "IPRange", is on), writes their Online and Offline lines to the daily status
+''' files, tells the managers its status and asks the clients for their details. Every command
+''' (notice) is logged and answered; those that change nothing it holds are left to the messaging
+''' server it stands in for: message relay and chat logs, device details, client updates and
+''' screenshots, the web admin and browser client on the web port.
 ''' </summary>
 Public Class main
 
@@ -33,16 +37,11 @@ Public Class main
     Private ReadOnly _clients As New List(Of ServerConnection)
     Private ReadOnly _tokens As New HashSet(Of String)
     Private _contactListener, _clientListener, _apiListener As TcpListener
-    Private _bindIP As IPAddress
     Private _clientPort As Integer
     Private _db As LSDb
     Private _companyID As Integer
     Private _users As User() = {}
-    Private _groups As Group() = {}
-    Private _rooms As ChatRoom() = {}
     Private _networks As IPRange() = {}
-    Private _mailSettings As List(Of Settings)
-    Private _clientSettings As ClientSettings
     Private _webSslError As String = String.Empty
     Private _apiSslError As String = String.Empty
 
@@ -55,12 +54,11 @@ Public Class main
         Try
             OpenDatabase()
             _companyID = _db.GetFirstCompanyID()
-            For Each type As String In {"updateuser", "updategroup", "chatroomupdate", "networks", "smtpsettings", "clientsettings"}
+            For Each type As String In {"updateuser", "networks"}
                 Reload(type)
             Next
             LoadCertificates()
             Dim contact As String = QuadaLio.ConfigOpt.GetOption("ContactServer", "")
-            If Not IPAddress.TryParse(contact.Split(":"c)(0), _bindIP) Then _bindIP = IPAddress.Any
             _contactListener = Listen(PortOf(If(contact.Contains(":"), contact.Split(":"c)(1), ""), 14130), AddressOf AcceptManager)
             _clientPort = PortOf(QuadaLio.ConfigOpt.GetOption("ApplicationPort", ""), 14121)
             _clientListener = Listen(_clientPort, AddressOf AcceptClient)
@@ -149,25 +147,10 @@ Public Class main
                     If Not _users.Any(Function(u) u.Active AndAlso u.UserID = c.User.UserID) Then c.Close()
                 Next
                 Return _users.Length & " users"
-            Case "updategroup"
-                _groups = _db.GetGroupList(_companyID)
-                Return _groups.Length & " departments"
-            Case "chatroomupdate", "chatroomdelete"
-                _rooms = _db.GetChatRoomListWithUsers(_companyID)
-                Return _rooms.Length & " chat rooms"
             Case "networks"
                 QuadaLio.ConfigOpt.Reload()
                 _networks = _db.GetIPRangeListWithUsers(_companyID)
-                Return String.Format("{0} networks, restriction {1}", _networks.Length, QuadaLio.ConfigOpt.GetOption("IPRange", "False"))
-            Case "smtpsettings"
-                _mailSettings = _db.GetSettings(_companyID, {"E1", "E2", "E3", "E4", "E5", "E6", "E7"})
-                Return _mailSettings.Count & " mail settings"
-            Case "clientsettings"
-                _clientSettings = _db.GetClientSettings(_companyID)
-                Return String.Format("client settings: remote desktop {0}, voice {1}, video {2}", _clientSettings.RemoteDesktop, _clientSettings.VoiceChat, _clientSettings.VideoChat)
-            Case "updatearchive"
-                QuadaLio.ConfigOpt.Reload()
-                Return "archive " & QuadaLio.ConfigOpt.GetOption("ArchiveLog", "False")
+                Return String.Format("{0} networks, restriction {1}", _networks.Length, Restricted())
         End Select
         Return Nothing
     End Function
@@ -221,11 +204,11 @@ Public Class main
 
     Private Function Listen(ByVal port As Integer, ByVal accept As Action(Of Socket)) As TcpListener
         Try
-            Dim l As New TcpListener(_bindIP, port)
+            Dim l As New TcpListener(IPAddress.Any, port)
             l.Start()
             Dim t As New Thread(Sub() AcceptLoop(l, accept)) With {.IsBackground = True, .Name = "main listener " & port}
             t.Start()
-            Log(String.Format("main: listening on {0}:{1}", _bindIP, port))
+            Log("main: listening on port " & port)
             Return l
         Catch ex As Exception
             Log(String.Format("main: port {0}: {1}", port, ex.Message))
@@ -252,20 +235,23 @@ Public Class main
     End Sub
 
     Private Sub Accept(ByVal s As Socket, ByVal kind As String, ByVal list As List(Of ServerConnection))
-        Dim c As New ServerConnection()
+        Dim c As New ServerConnection With {.Network = NetworkOf(CType(s.RemoteEndPoint, IPEndPoint).Address)}
         AddHandler c.Received, Sub(conn As OMConnection, b As Byte()) Login(c, Encoding.UTF8.GetString(b), kind, list)
         AddHandler c.StreamElement, AddressOf OnElement
         AddHandler c.Disconnected, Sub(conn As OMConnection, e As EventArgs)
+                                       Dim removed As Boolean
                                        SyncLock _lock
-                                           list.Remove(c)
+                                           removed = list.Remove(c)
                                        End SyncLock
+                                       If removed AndAlso c.User IsNot Nothing Then WriteStatus(c, "Offline")
                                    End Sub
         c.Start(s)
     End Sub
 
     ''' <summary>
     ''' The first data of a connection is its greeting. A manager is always let in; a chat client
-    ''' only as an active user. Anything else is logged and the connection closed.
+    ''' only as an active user, and while the network switch is on only from an authorized network
+    ''' or as a user "Other Networks" allows. Anything else is logged and the connection closed.
     ''' </summary>
     Private Sub Login(ByVal c As ServerConnection, ByVal greeting As String, ByVal kind As String, ByVal list As List(Of ServerConnection))
         Dim reply As String = Nothing
@@ -275,6 +261,9 @@ Public Class main
                 reply = Dns.GetHostName() & kind
             Else
                 c.User = _users.FirstOrDefault(Function(u) u.Active AndAlso String.Equals(u.LoginName, login, StringComparison.OrdinalIgnoreCase))
+                Dim n As IPRange = c.Network
+                If c.User IsNot Nothing AndAlso Restricted() AndAlso (n Is Nothing OrElse
+                        (n.Type = "O" AndAlso n.UserType = "U" AndAlso Not n.IPRangeUserList.Any(Function(u) u.UserID = c.User.UserID))) Then c.User = Nothing
                 If c.User IsNot Nothing Then reply = c.User.DisplayName & "^" & If(c.User.Role = "A" OrElse c.User.Role = "M", c.User.Role, "U")
             End If
         End If
@@ -288,7 +277,56 @@ Public Class main
         SyncLock _lock
             list.Add(c)
         End SyncLock
+        If c.User IsNot Nothing Then WriteStatus(c, "Online")
         Log("login: " & greeting.Replace(ChrW(30), ""))
+    End Sub
+
+    ''' <summary>The network switch of the Networks page (option "IPRange", on unless stored off).</summary>
+    Private Shared Function Restricted() As Boolean
+        Return String.Equals(QuadaLio.ConfigOpt.GetOption("IPRange", "True"), "True", StringComparison.OrdinalIgnoreCase)
+    End Function
+
+    ''' <summary>
+    ''' The first authorized network (Type "R") whose entries hold the address: an address, a range
+    ''' "from - to" or an IPv6 address, separated by ";". Else "Other Networks" (Type "O").
+    ''' </summary>
+    Private Function NetworkOf(ByVal address As IPAddress) As IPRange
+        Dim a As Byte() = address.GetAddressBytes()
+        For Each n As IPRange In _networks.Where(Function(x) x.Type = "R")
+            For Each entry As String In If(n.Value, "").Split(";"c)
+                Dim ends As String() = entry.Split("-"c)
+                Dim first, last As IPAddress
+                If IPAddress.TryParse(ends(0).Trim(), first) AndAlso IPAddress.TryParse(ends(ends.Length - 1).Trim(), last) AndAlso
+                        CompareBytes(a, first.GetAddressBytes()) >= 0 AndAlso CompareBytes(a, last.GetAddressBytes()) <= 0 Then Return n
+            Next
+        Next
+        Return _networks.FirstOrDefault(Function(x) x.Type = "O")
+    End Function
+
+    ''' <summary>Compares two addresses byte by byte; one of another family never falls in a range.</summary>
+    Private Shared Function CompareBytes(ByVal x As Byte(), ByVal y As Byte()) As Integer
+        If x.Length <> y.Length Then Return Integer.MinValue
+        For i As Integer = 0 To x.Length - 1
+            If x(i) <> y(i) Then Return x(i).CompareTo(y(i))
+        Next
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Appends a chat client's status line to today's file in LSDb.StatusFolder, in the layout the
+    ''' manager reads: UserID,StatusDate,DisplayName,Status,Network,DeviceID,IsMobile.
+    ''' </summary>
+    Private Sub WriteStatus(ByVal c As ServerConnection, ByVal status As String)
+        Try
+            Dim fields As String() = {CStr(c.User.UserID), Now.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture), c.User.DisplayName, status, If(c.Network Is Nothing, "", c.Network.Name), "", "0"}
+            Dim line As String = String.Join(",", fields.Select(Function(f) If(f, "").Replace("&", "&#38;").Replace(",", "&#44;")).ToArray()) & vbCrLf
+            SyncLock _lock
+                Directory.CreateDirectory(LSDb.StatusFolder())
+                File.AppendAllText(Path.Combine(LSDb.StatusFolder(), Now.ToString("yyyyMMdd") & ".csv"), line)
+            End SyncLock
+        Catch ex As Exception
+            Log("main.WriteStatus: " & ex.Message)
+        End Try
     End Sub
 
     ''' <summary>
@@ -350,9 +388,6 @@ Public Class main
                         c.Send(ask)
                     Next
                     result = clients.Length & " clients asked"
-                Case "updatead"
-                    If a.Arg3 = "sync" Then result = ImportDirectoryUsers(a.Arg2) & " directory users added, " Else QuadaLio.ConfigOpt.Reload()
-                    result &= Reload(a.Type)
                 Case "restartwebapi", "restartwebapionly"
                     QuadaLio.ConfigOpt.Reload()
                     LoadCertificates()
@@ -372,27 +407,6 @@ Public Class main
         End Try
         Log(String.Format("notice {0} ({1}|{2}|{3}): {4}", a.Type, a.Arg1, Left(a.Arg2, 100), a.Arg3, If(result, "logged")))
         Return If(result, "OK").Replace(vbCr, " ").Replace(vbLf, " ")
-    End Function
-
-    ''' <summary>
-    ''' Adds the directory users (JSON list of ImportUser) the server does not have yet, each in the
-    ''' department of its GroupName (added when missing); returns how many were added.
-    ''' </summary>
-    Private Function ImportDirectoryUsers(ByVal json As String) As Integer
-        Dim known As User() = _db.GetUserList(_companyID)
-        Dim added As Integer
-        For Each iu As QuadaLio.ImportUser In JsonConvert.DeserializeObject(Of List(Of QuadaLio.ImportUser))(json)
-            If known.Any(Function(u) String.Equals(u.LoginName, iu.LoginName, StringComparison.OrdinalIgnoreCase)) Then Continue For
-            Dim groupID As Long? = Nothing
-            If Not String.IsNullOrEmpty(iu.GroupName) Then
-                Dim g As Group = _db.GetGroupList(_companyID).FirstOrDefault(Function(x) String.Equals(x.GroupName, iu.GroupName, StringComparison.OrdinalIgnoreCase))
-                groupID = If(g Is Nothing, _db.AddGroup(New Group With {.CompanyID = _companyID, .GroupName = iu.GroupName}), g.GroupID)
-            End If
-            _db.AddUser(_companyID, New User With {.LoginName = iu.LoginName, .DisplayName = iu.DisplayName, .MobilePhone = iu.Phone, .GroupId = groupID, .Role = "U", .Active = True})
-            added += 1
-        Next
-        _groups = _db.GetGroupList(_companyID)
-        Return added
     End Function
 
     Private Sub AcceptApi(ByVal s As Socket)

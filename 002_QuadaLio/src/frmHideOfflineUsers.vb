@@ -45,7 +45,7 @@ Public Class frmHideOfflineUsers
             If tmpRow.Cells(2).Value = "All" Then
                 Dim tmpValue As Boolean = tmpRow.Cells(0).Value
                 For Each Row As DataGridViewRow In HideOfflineUsersList.Rows
-                    Row.Cells(0).Value = tmpValue
+                    If Row IsNot tmpRow Then Row.Cells(0).Value = tmpValue
                 Next
             End If
         End If

@@ -2,9 +2,10 @@
 ' licence details (the manager's option "UpdateServer", http://127.0.0.1:14190/ by default), which
 ' these machines can't reach. A small HTTP server on loopback that answers from a local releases folder:
 '   GET /api/versions        latest server and client versions, the server's release date, download
-'                            and notes addresses (JSON, the manager's ClientServerVersionResponse)
+'                            and notes addresses (JSON, the manager's ClientServerVersionResponse);
+'                            TN (users turned inactive) when the manager reports its licence expired
+'   GET /files/<name>        a file of the releases folder (release notes .html as HTML)
 '   GET /api/pluginversions  latest plugin versions (JSON, {"Plugins":[{PluginName, Version, Message}]})
-'   GET /files/<name>        a file of the releases folder
 '   Every licence question (api/licensedetails, api/applecertificate) is refused: 403.
 ' The releases folder holds the packages, their version in the name:
 '   <name>_server_<version>.zip        server setup, a zip holding <name>_server_<version>.exe
@@ -62,7 +63,7 @@ Namespace UpdateServer
                         {"Server64BitPath", Address(base, If(Build64(all, server), server))}, {"Server_Notes_Path", Notes(base, server)},
                         {"ServerReleaseDate", If(server Is Nothing, "", File.GetLastWriteTime(Path.Combine(_folder, server.Name)).ToString("yyyy-MM-dd"))},
                         {"ClientVersion", VersionOf(client)}, {"ClientPath", Address(base, client)},
-                        {"Client64BitPath", Address(base, Build64(all, client))}, {"Client_Notes_Path", Notes(base, client)}, {"TN", False}}))
+                        {"Client64BitPath", Address(base, Build64(all, client))}, {"Client_Notes_Path", Notes(base, client)}, {"TN", ctx.Request.QueryString("expired") = "1"}}))
                 Case "api/pluginversions"
                     Dim plugins = all.Where(Function(x) x.Kind = "plugin").GroupBy(Function(x) x.Prefix).Select(Function(g) Newest(g.ToList(), "plugin")).
                         Select(Function(x) New Dictionary(Of String, Object) From {{"PluginName", x.Prefix}, {"Version", x.Version.ToString()}, {"Message", String.Format("Version {0} available", x.Version)}})
@@ -73,7 +74,7 @@ Namespace UpdateServer
                     Dim name As String = Uri.UnescapeDataString(p.Substring(Math.Min(p.Length, 6)))
                     Dim file As String = Path.Combine(_folder, name)
                     If p.StartsWith("files/") AndAlso name = Path.GetFileName(name) AndAlso IO.File.Exists(file) Then
-                        ctx.Response.ContentType = "application/octet-stream"
+                        ctx.Response.ContentType = If(name.EndsWith(".html", StringComparison.OrdinalIgnoreCase), "text/html; charset=utf-8", "application/octet-stream")
                         Dim data As Byte() = IO.File.ReadAllBytes(file)
                         ctx.Response.ContentLength64 = data.Length
                         ctx.Response.OutputStream.Write(data, 0, data.Length)

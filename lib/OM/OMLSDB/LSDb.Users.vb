@@ -131,7 +131,7 @@ Namespace OM.OMLSDB
 #Region "Status history"
 
         ''' <summary>StatusHistory in the program folder, where the server writes one yyyyMMdd.csv per day.</summary>
-        Private Shared Function StatusFolder() As String
+        Public Shared Function StatusFolder() As String
             Return Path.Combine(Path.GetDirectoryName(GetType(LSDb).Assembly.Location), "StatusHistory")
         End Function
 

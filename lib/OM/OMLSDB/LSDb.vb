@@ -248,7 +248,7 @@ CREATE TABLE IF NOT EXISTS APIKeys (ApikeyID INTEGER PRIMARY KEY AUTOINCREMENT, 
 CREATE TABLE IF NOT EXISTS DriveFiles (DriveFileID INTEGER PRIMARY KEY AUTOINCREMENT, CompanyID INTEGER, FileKey TEXT, FilePath TEXT);
 INSERT INTO Companies (CompanyID, CompanyName) SELECT 0, NULL WHERE NOT EXISTS (SELECT 1 FROM Companies);
 INSERT INTO IPRanges (CompanyID, Name, Value, Type, UserType, NetworkID, UpdatedDate)
-  SELECT MIN(CompanyID), 'Other Networks', '', 'O', 'A', 1, datetime('now', 'localtime') FROM Companies
+  SELECT c.CompanyID, 'Other Networks', '', 'O', 'A', 1, datetime('now', 'localtime') FROM (SELECT MIN(CompanyID) AS CompanyID FROM Companies) c
   WHERE NOT EXISTS (SELECT 1 FROM IPRanges WHERE Type = 'O');"
             Dim sql As String = ddl
             If provider = OMLSDB.Provider.ProviderEnum.MySQL Then
