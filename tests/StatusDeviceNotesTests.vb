@@ -337,7 +337,7 @@ Friend Class StatusData
 
     Public Shared Function Make() As StatusData
         Dim d As New StatusData
-        Dim p = "St" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim p = Unique("St")
         d.Dept = AddGroup(p)
         d.NameA = p & "A" : d.NameB = p & "B" : d.NameC = p & "C"
         d.A = AddUser(d.NameA, d.Dept) : d.B = AddUser(d.NameB, d.Dept) : d.C = AddUser(d.NameC, d.Dept)

@@ -320,9 +320,10 @@ Public Class main
         Try
             Dim fields As String() = {CStr(c.User.UserID), Now.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture), c.User.DisplayName, status, If(c.Network Is Nothing, "", c.Network.Name), "", "0"}
             Dim line As String = String.Join(",", fields.Select(Function(f) If(f, "").Replace("&", "&#38;").Replace(",", "&#44;")).ToArray()) & vbCrLf
+            Dim folder As String = LSDb.StatusFolder()
             SyncLock _lock
-                Directory.CreateDirectory(LSDb.StatusFolder())
-                File.AppendAllText(Path.Combine(LSDb.StatusFolder(), Now.ToString("yyyyMMdd") & ".csv"), line)
+                Directory.CreateDirectory(folder)
+                File.AppendAllText(Path.Combine(folder, Now.ToString("yyyyMMdd") & ".csv"), line)
             End SyncLock
         Catch ex As Exception
             Log("main.WriteStatus: " & ex.Message)
