@@ -104,6 +104,8 @@ Public Class LinkServerService
             _m.Start()
 
         Catch ex As Exception
+            LinkServerService.AppendFile("LinkServerService-OnStart: " + ex.ToString())
+            Throw
         End Try
 
     End Sub
