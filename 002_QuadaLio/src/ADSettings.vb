@@ -127,9 +127,12 @@ Public Class ADSettings
             WebAPIClient.AccessApi("updatead", COMPANY_ID, "", "", True)
         Catch ex As Exception
             AppendFile(ex)
+            btnSave.Enabled = True
+            Me.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
+            Return
         End Try
-        ' Reached whether or not saving threw, since exceptions are only logged, so the button and
-        ' cursor are always restored.
+        ' Reached only when saving succeeded; the Catch restores the button and cursor itself.
         btnSave.Enabled = True
         Me.Cursor = Cursors.Default
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
