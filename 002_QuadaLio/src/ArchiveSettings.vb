@@ -154,9 +154,13 @@ Public Class ArchiveSettings
             WebAPIClient.AccessApi("updatearchive", CStr(COMPANY_ID), "", "", True)
         Catch ex As Exception
             Func.AppendFile(ex)
+            btnSave.Enabled = True
+            Me.Cursor = Cursors.Default
+            MessageBox.Show("The archive settings could not be saved.")
+            Exit Sub
         End Try
-        ' Also reached after a logged failure, so the cursor and button are restored and the
-        ' dialog still closes with OK.
+        ' Reached only when the save succeeded, so the cursor and button are restored and the
+        ' dialog closes with OK.
         btnSave.Enabled = True
         Me.Cursor = Cursors.Default
         Me.DialogResult = DialogResult.OK
