@@ -19,7 +19,9 @@ Public Class CSClient
     RaiseEvent ContactServer_StatusChange(ConnectionStatus.CONNECTING, "")
     If Not MyBase.Connect() Then
       RaiseEvent ContactServer_StatusChange(ConnectionStatus.CONNECTION_FAILED, "")
+      Return False
     End If
+    Return True
   End Function
 
   Protected Sub RaiseContactServerStatusChange(s As ConnectionStatus, details As String)
