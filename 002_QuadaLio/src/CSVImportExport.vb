@@ -73,7 +73,11 @@ Public Class CSVImportExport
         End If
 
         Using reader As New StreamReader(filename, System.Text.Encoding.UTF8)
-            Dim headers As String() = reader.ReadLine().Split(","c)
+            Dim headerLine As String = reader.ReadLine()
+            If headerLine Is Nothing Then
+                Return dt
+            End If
+            Dim headers As String() = headerLine.Split(","c)
 
             For Each header In headers
                 ' Duplicate header names make Columns.Add throw.
