@@ -58,6 +58,7 @@ Public Class CurveUser
         Using pen As New Pen(Color.LightYellow, 1)
             GraphicsHelper.FillRoundedRectangle(e.Graphics, New Rectangle(Me.ClientRectangle.X, Me.ClientRectangle.Y, Me.ClientRectangle.Width, Me.ClientRectangle.Height), brush, 8)
         End Using
+        brush.Dispose()
     End Sub
 
     ''' <summary>
