@@ -197,7 +197,7 @@ Public Class DailyReport
                     _isDone = True
                 End If
                 If Not _isDone Then
-                    If sDate < earliestItem AndAlso eDate > earliestItem Then
+                    If sDate < earliestItem AndAlso eDate >= earliestItem Then
                         eDate = earliestItem.AddDays(-1)
                     End If
                 End If
