@@ -204,7 +204,7 @@ Public Class StatusDeviceNotesTests
         Assert.Contains(">" & p & "A <span class='ucount'>(30)</span></div>", h.DevicesHtml)
         Assert.Contains("<span class='title'>Android</span><span class='line-display'>u1@host1</span><span class='line-display sep'></span><span class='line-display'>10.0.0.1</span><br /><span class='line-display'>OS 1</span>", h.DevicesHtml)
         Assert.Contains("<span class='login-active'>Active Now", h.DevicesHtml)
-        Assert.Contains("<span class='logged-time'>2 day ago <img class='key-img'", h.DevicesHtml)
+        Assert.Contains("<span class='logged-time'>2 days ago <img class='key-img'", h.DevicesHtml)
         Assert.DoesNotContain("host50", h.DevicesHtml)
         ' "load more" (the page script's NextPage) adds B's other devices under B's one header.
         Dim page As New ChatScriptHelper(h)

@@ -404,7 +404,7 @@ Public Class DeviceHistory
 
                 If String.IsNullOrEmpty(timeDiff) Then Return "Just Now"
             Else
-                timeDiff = String.Format("{0} day", diffDays)
+                timeDiff = String.Format("{0} {1}", diffDays, IIf((diffDays > 1), "days", "day"))
             End If
 
             Return String.Format("{0} ago", timeDiff)
