@@ -3,7 +3,6 @@ Imports OM
 
 Public Class EmailSettings
 
-    Private _isSendTestMailDone As Boolean
     Private Sub EmailSettings_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             LoadEmailSettings()
@@ -16,7 +15,7 @@ Public Class EmailSettings
         Try
             Dim list As List(Of Settings) = gLS.GetSettings(COMPANY_ID, {"E1", "E2", "E3", "E4", "E5", "E6", "E7"})
             txtServer.Text = GetSettings(list, "E1")
-            ' Each Tag keeps the loaded value so CheckValueChanged can tell whether it was edited.
+            ' Each Tag keeps the loaded (or last tested) value so CheckValueChanged can tell whether it was edited.
             txtServer.Tag = txtServer.Text
             txtUsername.Text = GetSettings(list, "E2")
             txtUsername.Tag = txtUsername.Text
@@ -64,20 +63,22 @@ Public Class EmailSettings
             settingsList.Add(New Settings() With {.CompanyID = COMPANY_ID, .Type = "E5", .Value = txtFromEmail.Text})
             settingsList.Add(New Settings() With {.CompanyID = COMPANY_ID, .Type = "E6", .Value = txtPort.Text})
             settingsList.Add(New Settings() With {.CompanyID = COMPANY_ID, .Type = "E7", .Value = chkSSL.Checked})
-            ' Opening a test mail already ran this check against the loaded values, so it is not
-            ' repeated here.
-            If _isSendTestMailDone = False Then CheckValueChanged()
+            ' The Tags hold the loaded or last tested values, so only later edits reset the status.
+            CheckValueChanged()
             gLS.SaveSettings(settingsList)
             ' Not reached if SaveSettings throws, so the web service is only told after a store
             ' that did not fail.
             WebAPIClient.UpdateSMTPSettings()
         Catch ex As Exception
             AppendFile(ex)
+            btnSave.Enabled = True
+            Me.Cursor = Cursors.Default
+            MsgBox(ex.Message)
+            Return
         End Try
         btnSave.Enabled = True
         Me.Cursor = Cursors.Default
-        ' Reached even when saving threw; the error is only logged and the dialog still closes
-        ' with OK.
+        ' Reached only when saving did not throw; the dialog closes with OK.
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
@@ -94,13 +95,19 @@ Public Class EmailSettings
         Try
             With frmTestMail
                 CheckValueChanged()
-                _isSendTestMailDone = True
                 .ShowDialog(Me)
+                txtServer.Tag = txtServer.Text
+                txtUsername.Tag = txtUsername.Text
+                txtPassword.Tag = txtPassword.Text
+                txtFromEmail.Tag = txtFromEmail.Text
+                txtPort.Tag = txtPort.Text
+                chkSSL.Tag = chkSSL.Checked
             End With
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
         Me.Cursor = Cursors.Default
+        frmTestMail.Dispose()
         frmTestMail = Nothing
     End Sub
     Private Sub CheckValueChanged()
