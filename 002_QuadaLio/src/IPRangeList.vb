@@ -305,6 +305,7 @@ Public Class IPRangeList
         End Try
 
         Me.Cursor = Cursors.Default
+        dlg.Dispose()
         dlg = Nothing
     End Sub
 
@@ -330,6 +331,7 @@ Public Class IPRangeList
                         End With
                     End If
                 End With
+                dlg.Dispose()
             Else
                 Dim dlg As New IPRangeDetail()
                 With dlg
@@ -345,6 +347,7 @@ Public Class IPRangeList
                         End With
                     End If
                 End With
+                dlg.Dispose()
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
