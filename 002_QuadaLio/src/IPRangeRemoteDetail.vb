@@ -47,7 +47,7 @@ Public Class IPRangeRemoteDetail
             End If
             ' This runs for new entries too, with a fresh IPRange, so the full user list is always
             ' shown.
-            LoadListView(ip.IPRangeUserList)
+            LoadListView(If(ip Is Nothing, Nothing, ip.IPRangeUserList))
 
             Dim netIDs = gLS.GetIPRangeNetworkIDs(COMPANY_ID, IPRangeID)
             ' The returned IDs are hidden from the picker before a default icon is chosen below.
@@ -64,6 +64,7 @@ Public Class IPRangeRemoteDetail
 
         Catch ex As Exception
             AppendFile("SaveNotes", ex)
+            If IPRangeID > 0 Then btnOk.Enabled = False
         End Try
     End Sub
 
@@ -119,7 +120,7 @@ Public Class IPRangeRemoteDetail
         lstUsers.Items.Clear()
 
         For Each user In users
-            Dim it = lstUsers.Items.Add(String.Format(user.DisplayName), GetUserImageIndex(user.Role))
+            Dim it = lstUsers.Items.Add(user.DisplayName, GetUserImageIndex(user.Role))
             it.Tag = user.UserID
 
             If ipRangeUsers IsNot Nothing Then
