@@ -79,7 +79,7 @@ Module ListDatatable
                   For Each aProperty In commonProperties
 
                         ' Get the PropertyInfo from the object's type
-                        Dim propertyInfo As PropertyInfo = newObject.[GetType]().GetProperty(aProperty.Name)
+                        Dim propertyInfo As PropertyInfo = newObject.[GetType]().GetProperty(aProperty.Name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
 
                         ' Set our variable to either the value in the DataRow
                         ' or to the default value for the given type
