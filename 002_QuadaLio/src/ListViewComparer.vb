@@ -43,8 +43,8 @@ Public Class ListViewComparer
             ' The numeric and date tests apply only when both texts pass, so "10" vs "9" compares
             ' as 10 > 9 but "10" vs "abc" falls through to a text comparison.
             If IsNumeric(string_x) And IsNumeric(string_y) Then
-                Return Val(string_x) _
-                    .CompareTo(Val(string_y))
+                Return CDbl(string_x) _
+                    .CompareTo(CDbl(string_y))
             ElseIf IsDate(string_x) And IsDate(string_y) Then
                 ' IsDate and Date.Parse use the current culture, so date order follows the
                 ' machine's date format.
@@ -56,8 +56,8 @@ Public Class ListViewComparer
         Else
             ' Descending swaps the operands rather than negating the result.
             If IsNumeric(string_x) And IsNumeric(string_y) Then
-                Return Val(string_y) _
-                   .CompareTo(Val(string_x))
+                Return CDbl(string_y) _
+                   .CompareTo(CDbl(string_x))
             ElseIf IsDate(string_x) And IsDate(string_y) Then
                 Return Date.Parse(string_y) _
                     .CompareTo(Date.Parse(string_x))
