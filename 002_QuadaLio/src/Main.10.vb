@@ -66,6 +66,7 @@ Partial Public Class Main
 
             Dim currVer As New Version(lblServerVersionValue.Text)
             Dim currVerClient As New Version(lblClientVersionValue.Text)
+            If ServerClientVersion Is Nothing Then Exit Try
             Dim ServerLatest As Boolean = OnlineServerClientVersion.IsLatestVersion(New Version(ServerClientVersion.ServerVersion), currVer)
             Dim ClientLatest As Boolean = OnlineServerClientVersion.IsLatestVersion(New Version(ServerClientVersion.ClientVersion), currVerClient)
 
@@ -261,7 +262,7 @@ Partial Public Class Main
             If Not IsValidWindowPosition(l.X, l.Y, sw, sh) Then
                 If l.X < 0 Then l.X = 0
                 If l.Y < 0 Then l.Y = 0
-                SaveWindowSize(Width, Height, Location)
+                SaveWindowSize(Width, Height, l)
             End If
 
             Location = l
@@ -444,6 +445,7 @@ Partial Public Class Main
             ToggleLoadingUpdatePluginPicture(False)
         Catch ex As Exception
             Func.AppendFile("CheckPluginUpdates", ex)
+            ToggleLoadingUpdatePluginPicture(False)
             MsgBox(ex.Message)
         End Try
     End Sub
@@ -473,6 +475,7 @@ Partial Public Class Main
                 MsgBox(ex.Message)
             End Try
 
+            ofrm.Dispose()
             ofrm = Nothing
         Catch ex As Exception
             Func.AppendFile(ex)
@@ -530,6 +533,7 @@ Partial Public Class Main
             Dim smtp = New EmailSettings()
             Cursor = Cursors.WaitCursor
             smtp.ShowDialog(Me)
+            smtp.Dispose()
             ' Runs after the modal dialog closes, so the colour reflects what the dialog saved.
             ScrollToBottomInConfiguration(lblEmailSettings)
             SetSMTPStatusColor()
