@@ -65,8 +65,8 @@ Partial Public Class Main
             For Each chatRoom As ChatRoom In chatRooms
                 ' Every field is quoted so the comma-separated member names stay in one column.
                 ' The date uses the invariant culture so the file looks the same on every machine.
-                ' UpdatedDate must have a value, or the whole export stops in the Catch.
-                sb.AppendLine(String.Format("""{0}"",""{1}"",""{2}"",""{3}"",""{4}""", chatRoom.RoomName, chatRoom.OwnerName, chatRoom.ChatRoomUserList.Count, chatRoom.UpdatedDate.Value.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture), String.Join(", ", chatRoom.ChatRoomUserList.Select(Function(r) r.UserDisplayName).ToArray())))
+                ' A room whose UpdatedDate has no value gets an empty Last Updated field.
+                sb.AppendLine(String.Format("""{0}"",""{1}"",""{2}"",""{3}"",""{4}""", chatRoom.RoomName, chatRoom.OwnerName, chatRoom.ChatRoomUserList.Count, If(chatRoom.UpdatedDate.HasValue, chatRoom.UpdatedDate.Value.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture), ""), String.Join(", ", chatRoom.ChatRoomUserList.Select(Function(r) r.UserDisplayName).ToArray())))
             Next
 
             Dim sfdSaveFileDialog As SaveFileDialog = New SaveFileDialog()
