@@ -361,8 +361,7 @@ Partial Public Class Main
 
             Dim CONFIG = Path.Combine(My.Application.Info.DirectoryPath, "VoipServer", "tt5prosrv.xml")
 
-            ' Any error leaves the ports as parsed so far. The exception is dropped without
-            ' logging.
+            ' Any error leaves the ports as parsed so far. The exception is logged.
             If Not File.Exists(CONFIG) Then Return
 
             Dim doc As New Xml.XmlDocument
@@ -383,6 +382,7 @@ Partial Public Class Main
             Next
 
         Catch ex As Exception
+            AppendFile("LoadVOIPServerPortNo", ex)
         End Try
 
     End Sub
