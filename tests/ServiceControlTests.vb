@@ -37,6 +37,9 @@ Public Class ServiceControlTests
                 Assert.Equal({Server, "OutputMessengerVoIP"}, f.lstView.Items.Cast(Of ListViewItem)().Select(Function(x) x.Name).ToArray())
                 Assert.Equal("", ServerRow(f).SubItems(1).Text)
                 Assert.Equal("SERVICE_S", ServerRow(f).ImageKey)
+                ' Properties follows the selection, also after a deselection.
+                ServerRow(f).Selected = True : ServerRow(f).Selected = False : ServerRow(f).Selected = True
+                Assert.True(f.mnuServiceProperties.Enabled)
                 Assert.True(f.pnlMobileAppNotification.Top >= f.lstView.Bottom, "the push rows lie under the services list")
 
                 Dim push = f.lstMobileAppNotification.Items.Cast(Of ListViewItem)()

@@ -529,11 +529,12 @@ Partial Public Class Main
                     Else
                         tsbRun.Enabled = False
                         tsbStop.Enabled = False
-                        ' Properties is only disabled here and never re-enabled.
+                        ' Properties is disabled here and enabled again when a service is selected.
                         mnuServiceProperties.Enabled = False
                     End If
                     mnuServiceStart.Enabled = tsbRun.Enabled
                     mnuServiceStop.Enabled = tsbStop.Enabled
+                    mnuServiceProperties.Enabled = enabled
             End Select
         Catch ex As Exception
             Func.AppendFile(ex)
