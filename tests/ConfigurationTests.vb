@@ -126,6 +126,18 @@ Public Class ConfigurationTests
         End Using
         Assert.Contains(New X509Certificate2(pfx, "secret").Thumbprint, listed)
         Assert.Contains(" ", listed)
+        ' A file named as the default certificate is copied under another name, which the option then names.
+        Dim named = Path.Combine(NewDir("cfg-"), "server.pfx")
+        File.Copy(pfx, named)
+        Using f = Restart(), box As New MessageBoxes()
+            OnNextWindow("Select the Custom Certificate file", Sub(w) Answer(Of ComboBox)(w, named, "Open"))
+            OnNextWindow(title, Sub(w) Answer(Of TextBox)(w, "secret", "OK"))
+            Click(f.lblCustomCertificateBrowse)
+            Click(f.btnSave)
+        End Using
+        ConfigOpt.Reload()
+        Assert.Equal("customserver.pfx", ConfigOpt.GetOption("CustomCertificate", ""))
+        Assert.True(File.Exists(Path.Combine(ProgramDir, "customserver.pfx")))
     End Sub
 
     <Fact>

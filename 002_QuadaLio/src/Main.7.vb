@@ -45,7 +45,7 @@ Partial Public Class Main
                     MsgBox("Please provide a valid chat history log storage path")
                     txtLogPath.Focus()
                     Return False
-                ElseIf Not String.IsNullOrEmpty(txtLogPath.Tag) AndAlso Not txtLogPath.Text.Equals(txtLogPath.Tag) AndAlso Directory.Exists(txtLogPath.Text) AndAlso Directory.GetDirectories(txtLogPath.Text, "*", SearchOption.AllDirectories).Length > 0 Then
+                ElseIf Not String.IsNullOrEmpty(txtLogPath.Tag) AndAlso Not txtLogPath.Text.Equals(txtLogPath.Tag) AndAlso Directory.Exists(txtLogPath.Text) AndAlso Directory.GetFileSystemEntries(txtLogPath.Text).Length > 0 Then
                     If MsgBox("The Chat History Log Storage Path is not empty. Do you want to continue?", vbYesNo, "Server Manager") = MsgBoxResult.No Then
                         Return False
                     End If
@@ -61,7 +61,7 @@ Partial Public Class Main
                     MsgBox("Please provide a valid folder path!")
                     txtFileLogPath.Focus()
                     Return False
-                ElseIf Not String.IsNullOrEmpty(txtFileLogPath.Tag) AndAlso Not txtFileLogPath.Text.Equals(txtFileLogPath.Tag) AndAlso Directory.Exists(txtFileLogPath.Text) AndAlso Directory.GetDirectories(txtFileLogPath.Text, "*", SearchOption.AllDirectories).Length > 0 Then
+                ElseIf Not String.IsNullOrEmpty(txtFileLogPath.Tag) AndAlso Not txtFileLogPath.Text.Equals(txtFileLogPath.Tag) AndAlso Directory.Exists(txtFileLogPath.Text) AndAlso Directory.GetFileSystemEntries(txtFileLogPath.Text).Length > 0 Then
                     If MsgBox("The File Log Storage Path is not empty. Do you want to continue?", vbYesNo, "Server Manager") = MsgBoxResult.No Then
                         Return False
                     End If
@@ -162,6 +162,8 @@ Partial Public Class Main
                     ' application folder.
                     If crFileName = "server.pfx" Then
                         crFileName = "customserver.pfx"
+                        txtCustomCertificate.Text = crFileName
+                        SetOption("CustomCertificate", crFileName)
                     End If
                     Dim cr As String = Path.Combine(sBasePath, crFileName)
                     ' This is skipped when the file already sits at its target path, because
@@ -528,7 +530,7 @@ Partial Public Class Main
             If pnlExtension.Controls.Count > 0 Then
 
 
-                For Each ctl As Control In pnlExtension.Controls
+                For Each ctl As Control In pnlExtension.Controls.Cast(Of Control)().ToArray()
                     ctlType = ctl.GetType()
                     If ctlType = GetType(CentralLog) OrElse ctlType = GetType(StatusHistory) OrElse ctlType = GetType(NotesList) _
                         OrElse ctlType = GetType(IPRangeList) OrElse ctlType = GetType(DeviceHistory) _
