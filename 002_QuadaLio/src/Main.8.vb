@@ -343,7 +343,7 @@ Partial Public Class Main
         Try
             btnServices_Click(Nothing, Nothing)
         Catch ex As Exception
-
+            Func.AppendFile(ex)
         End Try
     End Sub
 
