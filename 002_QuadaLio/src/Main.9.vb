@@ -127,6 +127,7 @@ Partial Public Class Main
                     WebBrowserSSLCertificate = CStr(frmSSLSetting.cboCertificates.SelectedValue)
                     restartService = True
                 End If
+                frmSSLSetting.Dispose()
             End If
 
             If restartService Then
@@ -252,11 +253,12 @@ Partial Public Class Main
             OM.OMCommon.Func.DeleteFile(zipFilePath)
             SetSecurityProtocol()
 
-            Dim client As WebClient = New WebClient()
+            Using client As WebClient = New WebClient()
             Dim stTimestamp As String = "?t={0}"
             Dim str As String = String.Format(stTimestamp, DateAndTime.Now.ToLocalTime().ToString())
 
             client.DownloadFile(CStr(btnDownloadServer.Tag) & str, zipFilePath)
+            End Using
 
             If File.Exists(zipFilePath) Then
                 Dim directoryName As String = Path.GetDirectoryName(zipFilePath)
@@ -317,10 +319,11 @@ Partial Public Class Main
             If Not File.Exists(destPath) Then
                 DeletePrevUpdateFile(Path.GetFileName(destPath), deleteLatestFile)
                 SetSecurityProtocol()
-                Dim client As WebClient = New WebClient()
+                Using client As WebClient = New WebClient()
                 Dim stTimestamp As String = "?t={0}"
                 Dim stTimestampDate As String = String.Format(stTimestamp, DateAndTime.Now.ToLocalTime().ToString())
                 client.DownloadFile(sourcePath & stTimestampDate, destPath)
+                End Using
             End If
         Catch ex As Exception
             Func.AppendFile(ex)
