@@ -258,7 +258,9 @@ Public Class StatusDeviceNotesTests
                                             messages.Add(message(Sub() AddShareUser(n, p & "Nobody", "Owner")))
                                             AddShareUser(n, p & "Reader", "Read & Write")
                                             messages.Add(message(Sub() n.btnOk.PerformClick()))
-                                            AddShareUser(n, p & "Owner", "Owner")
+                                            ' Typed in full, not chosen from the list: the typed user is added, not the one chosen before.
+                                            n.txtUser.TBox.Text = p & "Owner" : n.cboRole.CBox.Text = "Owner"
+                                            Raise(n.lblAdd, "OnClick", EventArgs.Empty)
                                             n.btnOk.PerformClick()
                                         End Sub)
                                         list.btnNew.PerformClick()

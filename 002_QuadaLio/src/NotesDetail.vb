@@ -89,6 +89,9 @@ Public Class NotesDetail
 
             Dim userID As Long
             Long.TryParse(Me.txtUser.TBox.Tag, userID)
+            If Not _allUsers.Any(Function(c) c.UserID = userID AndAlso c.DisplayName.Equals(Me.txtUser.TBox.Text)) Then
+                userID = _allUsers.First(Function(c) c.DisplayName.Equals(Me.txtUser.TBox.Text)).UserID
+            End If
 
             AddNewRow(userID, CType(Me.cboRole.CBox.SelectedItem, UserListItem).RoleValue)
 
@@ -264,6 +267,7 @@ Public Class NotesDetail
 
     Private Sub RecordLinkPositions()
         Try
+            _links.Clear()
             For Each element As HtmlElement In webNote.Document.All
                 If element.TagName = "A" Then
                     Dim link As String = _reLink.Match(element.OuterHtml).Groups("link").Value
@@ -538,6 +542,7 @@ Public Class NotesDetail
             Return notesUser
         Catch ex As Exception
             Func.AppendFile("SaveNotesUser", ex)
+            Throw
         End Try
     End Function
 
