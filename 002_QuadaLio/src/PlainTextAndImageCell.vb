@@ -93,9 +93,13 @@ Public Class PlainTextAndImageCell
         End Get
         Set(ByVal value As Image)
             _imageValue = value
-            ' Assigning Nothing throws here. Left padding equals the image width so the text
+            ' Assigning Nothing clears the image size. Left padding equals the image width so the text
             ' starts after the image, while top, right and bottom keep the inherited values.
-            _imageSize = value.Size
+            If value Is Nothing Then
+                _imageSize = Size.Empty
+            Else
+                _imageSize = value.Size
+            End If
             With InheritedStyle.Padding
                 ' InheritedStyle needs the cell to belong to a DataGridView, so set Image only
                 ' after the cell is added.
