@@ -324,7 +324,7 @@ Public Class PluginBox
 
     ''' <summary>
     ''' Returns Nothing when no class name is set, when creation fails, or when the type does not
-    ''' implement IDownloadModule. Exceptions are swallowed, so callers only test for Nothing.
+    ''' implement IDownloadModule. Exceptions are reported through OnErrorMessage, so callers only test for Nothing.
     ''' </summary>
     Private Function CreateDownloadInstance() As IDownloadModule
         Dim downloadModule As IDownloadModule = Nothing
@@ -335,7 +335,8 @@ Public Class PluginBox
             End If
 
         Catch ex As Exception
-
+            Func.AppendFile("CreateDownloadInstance", ex)
+            OnErrorMessage(ex.Message)
         End Try
 
         Return downloadModule
@@ -383,6 +384,7 @@ Public Class PluginBox
         pnlConfiguration.Visible = False
         lnkUpdateNow.Visible = False
         pnlStatus.Visible = False
+        picPluginNotification.Visible = False
     End Sub
 
     ''' <summary>
@@ -514,6 +516,7 @@ Public Class PluginBox
     Private Sub RemoveHandlers()
         Try
             RemoveHandler EventHandlers.NotificationChange, AddressOf OnNotificationChange
+            RemoveHandler gMain.MAIN_PLUGIN_HOST.NewVersionAvailable, AddressOf OnNewVersionAvailable
         Catch ex As Exception
             Func.AppendFile(ex)
         End Try
@@ -751,7 +754,7 @@ Public Class PluginBox
 
     Private Sub PluginBox_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
         Try
-            ' Unsubscribes from NotificationChange so a disposed row no longer receives its calls.
+            ' Unsubscribes from NotificationChange and NewVersionAvailable so a disposed row no longer receives their calls.
             RemoveHandlers()
         Catch ex As Exception
             Func.AppendFile(ex)
