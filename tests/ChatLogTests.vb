@@ -82,6 +82,25 @@ Public Class ChatLogTests
     End Sub
 
     <Fact>
+    Public Sub GroupChatGoingOnNextDayShowsItsMembersOnBothDays()
+        Dim d = LogData.Make()
+        Dim name = Unique("Eve")
+        Dim e = gLS.AddUser(0, New User With {.LoginName = name.ToLower(), .DisplayName = name, .Active = True})
+        d.WriteLog(CStr(e), "202405", LogData.Row("2024-05-01T13:00:00", CStr(d.C), "R", d.NameC, "n1", "Day one", "GroupChatKey=g2", "IsGroupChat=1"),
+                   LogData.Row("2024-05-02T13:00:00", CStr(d.C), "R", d.NameC, "n2", "Day two", "GroupChatKey=g2", "IsGroupChat=1"))
+        Using f = TestEnv.StartManager()
+            Raise(f.btnUsers, "OnClick", EventArgs.Empty)
+            SelectRow(f, e)
+            f.mnuUserLog.PerformClick()
+            Dim c = f.pnlExtension.Controls.OfType(Of CentralLog)().Last()
+            Go(c, New Date(2024, 5, 1), New Date(2024, 5, 2))
+            Assert.Equal("n2 n1", Ids(c))
+            Assert.Equal(2, Regex.Matches(c._body.ToString(), Regex.Escape(name & ", " & d.NameC & "</div>")).Count)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AllUsersShowsEachUsersMessagesDayByDayUnderTheirNames()
         Dim d = LogData.Make()
         Using f = TestEnv.StartManager()
@@ -274,7 +293,7 @@ Friend Class LogData
     End Sub
 
     ''' <summary>A log line: the 44 fields in CsvLogEnum order, bare, with "&amp;" "," CR and LF written as codes.</summary>
-    Private Shared Function Row(ByVal time As String, ByVal userID As String, ByVal type As String, ByVal name As String, ByVal id As String, ByVal msg As String, ByVal ParamArray more() As String) As String
+    Friend Shared Function Row(ByVal time As String, ByVal userID As String, ByVal type As String, ByVal name As String, ByVal id As String, ByVal msg As String, ByVal ParamArray more() As String) As String
         Dim f(43) As String
         f(CsvLogEnum.CreatedTime) = time : f(CsvLogEnum.UserID) = userID : f(CsvLogEnum.Type) = type
         f(CsvLogEnum.DisplayName) = name : f(CsvLogEnum.MessageID) = id : f(CsvLogEnum.Message) = msg
@@ -284,7 +303,7 @@ Friend Class LogData
         Return String.Join(",", f.Select(Function(x) If(x, "").Replace("&", "&#38;").Replace(",", "&#44;").Replace(vbCr, "&#13;").Replace(vbLf, "&#10;")).ToArray())
     End Function
 
-    Private Sub WriteLog(ByVal folder As String, ByVal month As String, ByVal ParamArray rows() As String)
+    Friend Sub WriteLog(ByVal folder As String, ByVal month As String, ByVal ParamArray rows() As String)
         Dim dir = Path.Combine(LP, "0", folder)
         Directory.CreateDirectory(dir)
         File.WriteAllLines(Path.Combine(dir, month & ".csv"), rows)

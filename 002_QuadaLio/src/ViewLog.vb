@@ -166,6 +166,7 @@ Public Class ViewLog
             ' In single-user mode the file is read and sorted once, and later page calls reuse the
             ' cached list. In all-user mode each user's folder is read again on every call.
             If _chatLogs Is Nothing OrElse isAllUser Then
+                If isAllUser AndAlso _displayedUsers Is Nothing Then _displayedUsers = New List(Of Long)
                 If isAllUser AndAlso _displayedUsers.Where(Function(id) id = userID).Count = 0 Then
                     _displayedUsers.Add(userID)
                 End If
@@ -304,6 +305,7 @@ Public Class ViewLog
                         ' This is reset on every row so a reply record from the previous row
                         ' cannot be reused.
                         aReplyLog = Nothing
+                        isEdited = False
 
                         message = StringHelper.ReplaceNewlineToBR(message)
 
@@ -800,6 +802,7 @@ Public Class ViewLog
 
                 replyToMessage = String.Empty
                 aReplyLog = Nothing
+                isEdited = False
 
                 If Not String.IsNullOrEmpty(log.ReplyMessageID) Then
                     replyToMessage = HtmlHelper.GetReplyMessage(log.MessageID, aReplyLog, log.Message, 0, String.Empty, log.ReplyMessageID, Nothing, IIf(_clrbk = "greybk", "white", ""))
@@ -838,6 +841,7 @@ Public Class ViewLog
             Next
 
             ' Each room key is recorded once, even if it had no rows in range.
+            If _displayedRooms Is Nothing Then _displayedRooms = New List(Of String)
             If _displayedRooms.Where(Function(key) key = roomKey).Count = 0 Then
                 _displayedRooms.Add(roomKey)
             End If
@@ -904,6 +908,7 @@ Public Class ViewLog
             _startChat = True
             _prevName = String.Empty
             _prevDate = New Date(1900, 1, 1)
+            _prevGroupchatKey = String.Empty
 
             For Each log As CsvLogDetails In gChatMessages
                 ' Reactions and votes are skipped here because the caller's main loop has already
@@ -970,6 +975,7 @@ Public Class ViewLog
 
                     replyMessage = String.Empty
                     aReplyLog = Nothing
+                    isEdited = False
 
                     If Not String.IsNullOrEmpty(log.ReplyMessageID) Then
                         replyMessage = HtmlHelper.GetReplyMessage(log.MessageID, aReplyLog, log.Message, 0, String.Empty, log.ReplyMessageID, Nothing, IIf(_clrbk = "greybk", "white", ""))
@@ -1006,7 +1012,7 @@ Public Class ViewLog
                     ' These are updated only for written rows. The next row's IsLastUser check and
                     ' the caller's new-day check depend on them.
                     _prevGroupchatKey = log.GroupChatKey
-                    _prevName = log.DisplayName
+                    _prevName = fromDisplayName
                     _prevDate = chatDate
                 End If
             Next
