@@ -43,9 +43,9 @@ Public Class frmAPI
                 Dim list2_lo As Short = 65
                 For i As Integer = 0 To length - 1
                     If NextSecure(rdm, 2) = 0 Then
-                        result(i) = ChrW(NextSecure(rdm, 9) + list1_hi)
+                        result(i) = ChrW(NextSecure(rdm, 10) + list1_hi)
                     Else
-                        result(i) = ChrW(NextSecure(rdm, 25) + list2_lo)
+                        result(i) = ChrW(NextSecure(rdm, 26) + list2_lo)
                     End If
                 Next
                 Return New String(result)
@@ -158,7 +158,8 @@ Public Class frmAPI
             _isLoaded = True
             ToggleNotificationTab()
         Catch ex As Exception
-
+            AppendFile("LoadAPI", ex)
+            _isLoaded = True
         End Try
     End Sub
     Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
@@ -277,6 +278,7 @@ Public Class frmAPI
             Return False
         Catch ex As Exception
             AppendFile(ex)
+            Throw
         End Try
 
     End Function
