@@ -112,7 +112,7 @@ Public Class frmGroup
             lstUsers.Sorting = SortOrder.None
             lstUsers.Items.Clear()
             For Each g As OM.OMLSDB.DTO.Group In grps
-                Dim itm As ListViewItem = lstUsers.Items.Add(String.Format(g.GroupName), IMAGE.GROUP)
+                Dim itm As ListViewItem = lstUsers.Items.Add(g.GroupName, IMAGE.GROUP)
                 itm.Tag = g.GroupID
                 ' Setting Checked raises ItemChecked, which bolds the item.
                 If Not gr Is Nothing AndAlso gr.Where(Function(r) r.RestrictionGroupID = g.GroupID).Count > 0 Then
@@ -252,7 +252,7 @@ Public Class frmGroup
             lstHiddenDepartments.Items.Clear()
 
             For Each g As OM.OMLSDB.DTO.Group In grps
-                Dim itm As ListViewItem = lstHiddenDepartments.Items.Add(String.Format(g.GroupName), IMAGE.GROUP)
+                Dim itm As ListViewItem = lstHiddenDepartments.Items.Add(g.GroupName, IMAGE.GROUP)
                 itm.Tag = g.GroupID
                 ' The empty subitem gives column 1 a cell to draw in.
                 itm.SubItems.Add("")
