@@ -62,7 +62,7 @@ Public Class frmSSLSetting
     Private Sub LoadCertificates()
         Dim store As System.Security.Cryptography.X509Certificates.X509Store = New System.Security.Cryptography.X509Certificates.X509Store(System.Security.Cryptography.X509Certificates.StoreName.My, System.Security.Cryptography.X509Certificates.StoreLocation.LocalMachine)
         Try
-            store.Open(System.Security.Cryptography.X509Certificates.OpenFlags.ReadWrite)
+            store.Open(System.Security.Cryptography.X509Certificates.OpenFlags.ReadOnly)
             Dim certificates As System.Security.Cryptography.X509Certificates.X509Certificate2Collection = store.Certificates
             Dim certName As String = String.Empty
             Dim certThumbprint As String = String.Empty
