@@ -127,21 +127,23 @@ Module modCommon
         Public Const Member As String = "M"
     End Class
 
+    Private ReadOnly idRandom As New Random()
     Public Function GetUniqueAlphaNumericID() As String
         Try
             Dim chars As String
             chars = "ABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789"
             Dim size As Short = CShort(chars.Length)
-            Dim random As New Random()
             Dim sb As New StringBuilder()
 
             ' Six characters from 36 symbols give 36^6 = 2,176,782,336 possible IDs, and nothing
             ' here checks for duplicates. On an exception the error is logged and Nothing is
             ' returned.
-            For i As Integer = 1 To 6
-                Dim calc As Integer = random.Next(0, size)
-                sb.Append(chars.Substring(calc, 1))
-            Next
+            SyncLock idRandom
+                For i As Integer = 1 To 6
+                    Dim calc As Integer = idRandom.Next(0, size)
+                    sb.Append(chars.Substring(calc, 1))
+                Next
+            End SyncLock
 
             Return sb.ToString()
         Catch ex As Exception
