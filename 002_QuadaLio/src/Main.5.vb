@@ -22,6 +22,7 @@ Partial Public Class Main
                     DispCount(0)
                 End If
             End With
+            frmF.Dispose()
         Catch ex As Exception
             AppendFile(ex)
             MsgBox(ex.Message)
@@ -43,6 +44,7 @@ Partial Public Class Main
                     lstView.SelectedItems(0).SubItems(1).Text = .txtAPIkey.Text
                 End If
             End With
+            frmF.Dispose()
         Catch ex As Exception
             AppendFile(ex)
             MsgBox(ex.Message)
