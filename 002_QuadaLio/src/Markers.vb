@@ -1,4 +1,4 @@
-' Types the files name only in Imports statements (Main.4, Main.7, Main.8); nothing of them is used.
+' Types the files name only in Imports statements (Main.ServiceControlAndChatRooms, Main.SaveConfiguration, Main.LicenseAndNavigation); nothing of them is used.
 
 Public Class RESTfulClient
 End Class

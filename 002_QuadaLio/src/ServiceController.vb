@@ -2,7 +2,7 @@ Imports System.ServiceProcess
 Imports ServiceControl
 
 ''' <summary>
-''' The manager's status reads (New ServiceController(name).Status, Main.3.vb). It takes the place
+''' The manager's status reads (New ServiceController(name).Status, Main.StatusAndServices.vb). It takes the place
 ''' of System.ServiceProcess.ServiceController, which needs the Windows service control manager
 ''' that Mono lacks, and asks the stand-in (stubs/ServiceControl) instead. As the real one does,
 ''' Status throws for a service that is not installed.

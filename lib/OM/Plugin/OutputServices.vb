@@ -7,7 +7,7 @@ Namespace OM.Plugin
     ''' etc.). Each one's files are under &lt;program folder&gt;/Plugins/Output/&lt;Apache|MySQL|Obo&gt;.
     ''' Their ports are read from Plugins/Output/ports.ini (lines "WebPort=..", "SqlPort=..",
     ''' "OboPort=..") when it is there, else the defaults below. Service names, programs and arguments
-    ''' are the ones Main.2.vb LoadPluginServices lists, so the manager's service list finds them.
+    ''' are the ones Main.LoadAndRefresh.vb LoadPluginServices lists, so the manager's service list finds them.
     ''' </summary>
     Public Class OutputServices
         Private Shared ReadOnly OutputFolder As String = Path.Combine(PluginServices.PluginFolder, "Output")
