@@ -254,10 +254,10 @@ Partial Public Class Main
             SetSecurityProtocol()
 
             Using client As WebClient = New WebClient()
-            Dim stTimestamp As String = "?t={0}"
-            Dim str As String = String.Format(stTimestamp, DateAndTime.Now.ToLocalTime().ToString())
+                Dim stTimestamp As String = "?t={0}"
+                Dim str As String = String.Format(stTimestamp, DateAndTime.Now.ToLocalTime().ToString())
 
-            client.DownloadFile(CStr(btnDownloadServer.Tag) & str, zipFilePath)
+                client.DownloadFile(CStr(btnDownloadServer.Tag) & str, zipFilePath)
             End Using
 
             If File.Exists(zipFilePath) Then
@@ -320,9 +320,9 @@ Partial Public Class Main
                 DeletePrevUpdateFile(Path.GetFileName(destPath), deleteLatestFile)
                 SetSecurityProtocol()
                 Using client As WebClient = New WebClient()
-                Dim stTimestamp As String = "?t={0}"
-                Dim stTimestampDate As String = String.Format(stTimestamp, DateAndTime.Now.ToLocalTime().ToString())
-                client.DownloadFile(sourcePath & stTimestampDate, destPath)
+                    Dim stTimestamp As String = "?t={0}"
+                    Dim stTimestampDate As String = String.Format(stTimestamp, DateAndTime.Now.ToLocalTime().ToString())
+                    client.DownloadFile(sourcePath & stTimestampDate, destPath)
                 End Using
             End If
         Catch ex As Exception
