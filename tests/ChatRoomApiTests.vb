@@ -164,6 +164,20 @@ Public Class ChatRoomApiTests
         Assert.True(String.IsNullOrEmpty(r.PhotoKey))
         Assert.False(File.Exists(Path.Combine(CHATROOM_PHOTO_PATH, room.PhotoKey)) OrElse File.Exists(Path.Combine(CHATROOM_PHOTO_SMALL_PATH, room.PhotoKey)))
         Assert.Contains("""Arg2"":""" & room.RoomKey & """,""Arg3"":""" & ben.UserKey & """", sent)
+        ' A room deleted meanwhile is not reported as saved: the error shows and the dialog stays open.
+        Dim shown As String = Nothing, stayed As Boolean
+        OpenRooms(f, room.RoomName)
+        OnNextDialog(Of frmChatRoom)(Sub(d)
+                                         gLS.DeleteChatRoomByRoomId(room.ChatRoomID, COMPANY_ID)
+                                         Dim box = OnNextMessageBox(Sub(t) shown = t)
+                                         d.btnOk.PerformClick()
+                                         stayed = d.Visible
+                                         d.Close()
+                                         box.Dispose()
+                                     End Sub)
+        Raise(f, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Assert.True(stayed)
+        Assert.False(String.IsNullOrEmpty(shown))
         f.Close()
     End Sub
 

@@ -196,7 +196,8 @@ Public Class frmChatRoom
             End If
             Return False
         Catch ex As Exception
-
+            AppendFile("frmChatRoom.SaveChatRoom", ex)
+            MsgBox(ex.Message)
         End Try
     End Function
 
@@ -352,7 +353,8 @@ Public Class frmChatRoom
                 SbUNames.Remove(SbUNames.Length - 2, 2)
             End If
         Catch ex As Exception
-
+            ' SaveChatRoom shows the error and keeps the dialog open.
+            Throw
         End Try
     End Sub
 
