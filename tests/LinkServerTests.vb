@@ -238,7 +238,8 @@ Public Class LinkServerTests
         Dim login = Unique("st")
         Dim id = db.AddUser(COMPANY_ID, New User With {.LoginName = login, .DisplayName = "St, " & login, .Role = "U", .Active = True})
         Dim file = IO.Path.Combine(LSDb.StatusFolder(), Date.Today.ToString("yyyyMMdd") & ".csv")
-        Dim lines = Function() If(IO.File.Exists(file), IO.File.ReadAllLines(file).Where(Function(l) l.StartsWith(id & ",")).ToArray(), {})
+        ' Read as the manager reads it, sharing the file with the server's appends.
+        Dim lines = Function() If(IO.File.Exists(file), New OM.FileReader.ReverseLineReader(file).Reverse().Where(Function(l) l.StartsWith(id & ",")).ToArray(), {})
         Dim srv As New main()
         srv.Start()
         Try
